@@ -15,8 +15,8 @@ Partial Public Class Editor
     Friend WithEvents TitulSub1 As System.Windows.Forms.TextBox
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
 
-    Public Cartel As NORRATRA.CARTEL
-    Public Idioma As NORRATRA.IDIOMA
+    Public Cartel As NORRATRA.CARTEL = GetCartel()
+    Public Idioma As NORRATRA.IDIOMA = GetIdioma()
     Public CaracteresXLinea As Integer
 
     Private CharSet ' Character set.
@@ -27,15 +27,29 @@ Partial Public Class Editor
     Private Tipo_ES_SC, Tipo_ES_SC1 As Integer
     Private Tiempo_msg, Tiempo_msg1 As Integer
     Private Lineas() As String
-    Public CharValido() As Boolean
+    Public CharValido(255) As Boolean
     Public TeclaPulsada As Char
 
 
     Public uni2Cartel() As Unicode2Cartel
 
-    Private CartelUnicode As ConversionUnicode
+    Private CartelUnicode As ConversionUnicode = New ConversionUnicode(Idioma)
 
-    Private Sub Editor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ' Mensaje: un mensaje del cartel, tal como se guarda en los ficheros .ssN (Mensaje() con BinaryFormatter)
+    <Serializable()> Public Structure Mensaje
+        Dim Titulo As String
+        Dim Lines() As String ' 16 lineas: 0-7 frontal, 8-15 trasera
+        Dim MScroll, Velocidad, Brillo As Integer ' Frontal
+        Dim MScrollF, VelocidadF, BrilloF As Integer ' Trasera
+    End Structure
+
+    Public Ruta As String = "" ' Ruta del fichero
+    Public MensList() As Mensaje ' Lista de mensajes
+    Public m_changed As Boolean ' True si la lista de mensajes ha cambiado
+    Private Titulo As String ' Titulo del mensaje en edicion
+    Private Sorter As New DatosSorter ' Orden de la lista por titulo
+
+    Private Sub Editor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Busy cursor.
         Cursor = Cursors.AppStarting
 
@@ -323,6 +337,9 @@ Partial Public Class Editor
             Tiempo_msg = My.Settings.VSCROLL
             Velocitat.Text = CStr(Tiempo_msg)
         End If
+        ' La parte trasera toma el modo y la velocidad de la frontal
+        Tipo_ES_SC1 = Tipo_ES_SC
+        Tiempo_msg1 = Tiempo_msg
         If Not PreviewMsg Is Nothing Then
             Timer1.Enabled = False
             Timer1.Enabled = True
@@ -342,6 +359,137 @@ Partial Public Class Editor
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
+    End Sub
+
+    Private Sub Titul1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Titul1.TextChanged
+        ' El titulo del mensaje en edicion (el cartel guarda 20 caracteres: MaxLength de Titul1)
+        Titulo = IIf(Titul1.Text <> "", Titul1.Text, Nothing)
+        p_changed = True
+    End Sub
+
+    ' Mensaje con los valores de los campos de edicion
+    Private Function Mensaje_Editado() As Mensaje
+        Dim m As New Mensaje
+        m.Titulo = Titulo
+        ReDim m.Lines(15)
+        If Lineas IsNot Nothing Then Array.Copy(Lineas, m.Lines, Lineas.Length)
+        m.MScroll = Tipo_ES_SC
+        m.Velocidad = Tiempo_msg
+        m.Brillo = Val(Brillo.Text)
+        m.MScrollF = Tipo_ES_SC1
+        m.VelocidadF = Tiempo_msg1
+        m.BrilloF = Val(Brillo1.Text)
+        Return m
+    End Function
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' Añadir el mensaje a la lista
+        If MensList Is Nothing Then
+            ReDim MensList(0)
+        Else
+            ReDim Preserve MensList(MensList.Length)
+        End If
+        MensList(MensList.Length - 1) = Mensaje_Editado()
+        Refrescar_Lista()
+        m_changed = True
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        ' Cambiar el mensaje seleccionado
+        If Lista.SelectedItems.Count > 0 Then
+            Dim Idx As Integer = Lista.SelectedItems(0).Index
+            MensList(Idx) = Mensaje_Editado()
+            Refrescar_Lista()
+            Lista.Items(Idx).Selected = True
+            m_changed = True
+        End If
+    End Sub
+
+    Private Sub Lista_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Lista.SelectedIndexChanged
+        ' Cargar el mensaje seleccionado en los campos de edicion
+        If Lista.SelectedItems.Count = 0 Then Exit Sub
+        Dim m As Mensaje = MensList(Lista.SelectedItems(0).Index)
+        Titul1.Text = m.Titulo
+        Dim Cajas() As TextBox = {TextBox1, TextBox2, TextBox3, TextBox4, TextBox5, TextBox6, TextBox7, TextBox8, TextBox9, TextBox10, TextBox11, TextBox12, TextBox13, TextBox14, TextBox15, TextBox16}
+        For i As Integer = 0 To 15
+            If m.Lines IsNot Nothing AndAlso i < m.Lines.Length Then
+                Cajas(i).Text = m.Lines(i)
+            Else
+                Cajas(i).Text = ""
+            End If
+        Next
+        RadioButton1.Checked = (m.MScroll <> 1)
+        RadioButton2.Checked = (m.MScroll = 1)
+        Tipo_ES_SC = m.MScroll
+        Tiempo_msg = m.Velocidad
+        Velocitat.Text = CStr(Tiempo_msg)
+        Brillo.Text = m.Brillo
+        Tipo_ES_SC1 = m.MScrollF
+        Tiempo_msg1 = m.VelocidadF
+        Brillo1.Text = m.BrilloF
+    End Sub
+
+    Private Sub Lista_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles Lista.ColumnClick
+        ' Ordenar por titulo; cada click invierte el orden
+        If MensList Is Nothing Then Exit Sub
+        Array.Sort(MensList, Sorter)
+        Sorter.SortDirection = IIf(Sorter.SortDirection = DatosSorter.Direction.Up, DatosSorter.Direction.Down, DatosSorter.Direction.Up)
+        Refrescar_Lista()
+    End Sub
+
+    Public Sub Refrescar_Lista()
+        Lista.Items.Clear()
+        If MensList Is Nothing Then Exit Sub
+        For Each m As Mensaje In MensList
+            Lista.Items.Add(m.Titulo)
+        Next
+    End Sub
+
+    Public Sub Abrir_Archivo(ByVal Archivo As String)
+        ' El fichero guarda el texto en la codificacion del cartel
+        Dim stream As New IO.FileStream(Archivo, IO.FileMode.Open)
+        Try
+            MensList = CType(New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Deserialize(stream), Mensaje())
+        Finally
+            stream.Close()
+        End Try
+        For i As Integer = 0 To MensList.Length - 1
+            MensList(i) = CartelUnicode.ConvertirCartelToCrhW(MensList(i))
+        Next
+        Ruta = Archivo
+        Refrescar_Lista()
+        m_changed = False
+    End Sub
+
+    Public Sub Guardar_Archivo()
+        If Ruta = "" Then
+            Guardar_Archivo_como()
+            Exit Sub
+        End If
+        Dim Datos(-1) As Mensaje
+        If MensList IsNot Nothing Then
+            ReDim Datos(MensList.Length - 1)
+            For i As Integer = 0 To MensList.Length - 1
+                Datos(i) = CartelUnicode.ConvertirCrWToCartel(MensList(i))
+            Next
+        End If
+        Dim stream As New IO.FileStream(Ruta, IO.FileMode.Create)
+        Try
+            Call New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Serialize(stream, Datos)
+        Finally
+            stream.Close()
+        End Try
+        m_changed = False
+    End Sub
+
+    Public Sub Guardar_Archivo_como()
+        Dim SaveFileDialog As New SaveFileDialog
+        SaveFileDialog.Filter = NORRATRA.GetFilter(Cartel, Idioma)
+        If SaveFileDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            Ruta = SaveFileDialog.FileName
+            Guardar_Archivo()
+            Text = NORRATRA.NombreCartel + " - " + NORRATRA.NombreIdioma(Idioma) + " - " + Ruta
+        End If
     End Sub
 
 End Class

@@ -7,6 +7,13 @@ Public Class Main
     Public ChangeLang As Boolean = False
     Private m_ChildFormNumber As Integer
 
+    ' El editor activo (la ventana MDI hija activa), Nothing si no hay ninguno
+    Public ReadOnly Property FrmActivo() As Editor
+        Get
+            Return TryCast(Me.ActiveMdiChild, Editor)
+        End Get
+    End Property
+
     Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = My.Application.Info.Title + " - V" + My.Application.Info.Version.Major.ToString + "." + My.Application.Info.Version.Minor.ToString + "." + My.Application.Info.Version.Build.ToString + "." + My.Application.Info.Version.MinorRevision.ToString
         Me.Cursor = Cursors.AppStarting()
