@@ -160,46 +160,46 @@ Public Class NORRATRA
     Public Shared Function GetFilter(ByVal valorCartel As CARTEL, ByVal valorIdioma As IDIOMA) As String
         Dim filtro As String = "NORRATRA 900 - WE|*.SS2"
 
-        ' The filter is built from the stored sign and language. When no pair matches, the SS2
+        ' The filter is built from the given sign and language. When no pair matches, the SS2
         ' default set above is returned.
-        If GetCartel() = NORRATRA.CARTEL.NORRATRA900 Then
-            If GetIdioma() = NORRATRA.IDIOMA.WE Then
+        If valorCartel = NORRATRA.CARTEL.NORRATRA900 Then
+            If valorIdioma = NORRATRA.IDIOMA.WE Then
                 filtro = "NORRATRA900 WE   (*.SS2)|*.SS2"
             End If
 
-            If GetIdioma() = NORRATRA.IDIOMA.NL Then
+            If valorIdioma = NORRATRA.IDIOMA.NL Then
                 filtro = "NORRATRA900 NL   (*.SS3)|*.SS3"
             End If
 
-            If GetIdioma() = NORRATRA.IDIOMA.RU_PL Then
+            If valorIdioma = NORRATRA.IDIOMA.RU_PL Then
                 filtro = "NORRATRA900 RU-PL   (*.SS4)|*.SS4"
             End If
         End If
 
-        If GetCartel() = NORRATRA.CARTEL.NORRATRA700 Then
-            If GetIdioma() = NORRATRA.IDIOMA.WE Then
+        If valorCartel = NORRATRA.CARTEL.NORRATRA700 Then
+            If valorIdioma = NORRATRA.IDIOMA.WE Then
                 filtro = "NORRATRA700 WE   (*.SS5)|*.SS5"
             End If
 
-            If GetIdioma() = NORRATRA.IDIOMA.NL Then
+            If valorIdioma = NORRATRA.IDIOMA.NL Then
                 filtro = "NORRATRA700 NL   (*.SS6)|*.SS6"
             End If
 
-            If GetIdioma() = NORRATRA.IDIOMA.RU_PL Then
+            If valorIdioma = NORRATRA.IDIOMA.RU_PL Then
                 filtro = "NORRATRA700 RU-PL   (*.SS7)|*.SS7"
             End If
         End If
 
-        If GetCartel() = NORRATRA.CARTEL.BRISA Then
-            If GetIdioma() = NORRATRA.IDIOMA.WE Then
+        If valorCartel = NORRATRA.CARTEL.BRISA Then
+            If valorIdioma = NORRATRA.IDIOMA.WE Then
                 filtro = "BRISA WE   (*.SS8)|*.SS8"
             End If
 
-            If GetIdioma() = NORRATRA.IDIOMA.NL Then
+            If valorIdioma = NORRATRA.IDIOMA.NL Then
                 filtro = "BRISA NL   (*.SS9)|*.SS9"
             End If
 
-            If GetIdioma() = NORRATRA.IDIOMA.RU_PL Then
+            If valorIdioma = NORRATRA.IDIOMA.RU_PL Then
                 filtro = "BRISA RU-PL   (*.SS10)|*.SS10"
             End If
         End If

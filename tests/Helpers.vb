@@ -1,0 +1,59 @@
+Imports System.Reflection
+
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
+' Ayudas de las pruebas: contestar los cuadros modales que abre el programa
+Public Module Helpers
+
+    ' Cuando se abra un formulario modal cuyo tipo se llama typeName, ejecuta accion sobre el (una vez)
+    Public Sub AlAbrir(ByVal typeName As String, ByVal accion As Action(Of Form))
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.GetType().Name = typeName AndAlso f.Visible Then
+                                       t.Stop()
+                                       accion(f)
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    ' Contesta el proximo MsgBox con la respuesta dada
+    Public Sub Contestar(ByVal respuesta As DialogResult)
+        AlAbrir("MessageBoxForm", Sub(f) f.DialogResult = respuesta)
+    End Sub
+
+    ' Procesa los eventos de la interfaz durante ms milisegundos
+    Public Sub Esperar(ByVal ms As Integer)
+        Dim fin As Date = Now.AddMilliseconds(ms)
+        Do While Now < fin
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ' El formulario principal, tal como lo crea My.Application, mostrado
+    Public Function NuevoMain() As Main
+        Dim app As Object = SmartSign2.My.MyProject.Application
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+        app.GetType().GetMethod("OnCreateMainForm", flags).Invoke(app, Nothing)
+        Dim frm As Main = app.GetType().GetProperty("MainForm", flags).GetValue(app, Nothing)
+        frm.ChangeLang = True ' cerrar la ventana en las pruebas no termina el proceso
+        frm.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    ' Un editor nuevo de Main para el cartel y el idioma dados, contestando CartelSelect con OK
+    Public Function NuevoEditor(ByVal m As Main, ByVal cartel As NORRATRA.CARTEL, ByVal idioma As NORRATRA.IDIOMA) As Editor
+        NORRATRA.SetCartel(cartel)
+        NORRATRA.SetIdioma(idioma)
+        AlAbrir("CartelSelect", Sub(f) CType(f, CartelSelect).Button1.PerformClick())
+        m.Crear_mdi_child()
+        Application.DoEvents()
+        Return m.FrmActivo
+    End Function
+
+End Module
