@@ -5,6 +5,15 @@ Imports System.Reflection
 ' Ayudas de las pruebas: contestar los cuadros modales que abre el programa
 Public Module Helpers
 
+    ' El programa lee sus tablas de caracteres junto al ejecutable, que en las pruebas es el del test host
+    Sub New()
+        Dim origen As String = IO.Path.GetDirectoryName(New Uri(GetType(Main).Assembly.CodeBase).LocalPath)
+        Dim destino As String = IO.Path.GetDirectoryName(Application.ExecutablePath)
+        For Each f As String In {"charsWE.h", "convertWE.h"}
+            IO.File.Copy(IO.Path.Combine(origen, f), IO.Path.Combine(destino, f), True)
+        Next
+    End Sub
+
     ' Cuando se abra un formulario modal cuyo tipo se llama typeName, ejecuta accion sobre el (una vez)
     Public Sub AlAbrir(ByVal typeName As String, ByVal accion As Action(Of Form))
         Dim t As New Timer With {.Interval = 50}
