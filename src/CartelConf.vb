@@ -118,7 +118,8 @@ Public Class CartelConf
 
     ''' <summary>
     ''' Warns once per opened form, on first focus of a brightness or speed control. Yes unlocks all
-    ''' four; No moves focus to Button2, so nothing can be edited.
+    ''' four; No disables their group, so none can be edited (not even by the click that brought the
+    ''' warning), and moves focus to Button2.
     ''' </summary>
     Private Sub Control_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackBar1.Enter, TrackBar2.Enter, TextBox1.Enter, TextBox2.Enter
         If Not AvisoModificar Then
@@ -128,6 +129,7 @@ Public Class CartelConf
                 AvisoModificar = True
                 CType(sender, Windows.Forms.Control).Select()
             Else
+                GroupBox1.Enabled = False
                 Button2.Select()
             End If
         End If

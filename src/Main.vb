@@ -427,6 +427,9 @@ Public Class Main
         End If
 
         ObjPD.Document = pdoc
+        ' Under Mono a preview leaves its own controller on pdoc, and the dialog wraps whatever it
+        ' finds, so pdoc gets a fresh one.
+        pdoc.PrintController = New StandardPrintController
         If ObjPD.ShowDialog = Windows.Forms.DialogResult.OK Then
             pdoc.Print()
         End If
@@ -447,6 +450,9 @@ Public Class Main
             End If
 
             ObjPP.Document = pdoc
+            ' Under Mono the preview reuses a wrapped controller left by the last print or preview,
+            ' so pdoc gets a fresh one.
+            pdoc.PrintController = New StandardPrintController
             ' The preview raises PrintPage for every page, using the same DocStr and position
             ' counter as printing.
             ObjPP.ShowDialog()
@@ -519,7 +525,9 @@ Public Class Main
     End Sub
 
     Private Sub PrintSetupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintSetupToolStripMenuItem.Click
-
+        Dim ObjPS As New PageSetupDialog
+        ObjPS.Document = pdoc
+        ObjPS.ShowDialog()
     End Sub
 
     Private Sub String3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles String3.Click
