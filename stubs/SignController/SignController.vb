@@ -14,7 +14,7 @@ Module SignController
     Private Declare Function LcGrantpt Lib "libc.so.6" Alias "grantpt" (fd As Integer) As Integer
     Private Declare Function LcUnlockpt Lib "libc.so.6" Alias "unlockpt" (fd As Integer) As Integer
     Private Declare Function LcPtsname Lib "libc.so.6" Alias "ptsname" (fd As Integer) As IntPtr
-    Private Declare Function LcOpen Lib "libc.so.6" Alias "open" (path As String, flags As Integer) As Integer
+    Private Declare Function LcOpen Lib "libc.so.6" Alias "open" (<MarshalAs(UnmanagedType.LPStr)> path As String, flags As Integer) As Integer
     Private Declare Function LcTcgetattr Lib "libc.so.6" Alias "tcgetattr" (fd As Integer, termios As Byte()) As Integer
     Private Declare Sub LcCfmakeraw Lib "libc.so.6" Alias "cfmakeraw" (termios As Byte())
     Private Declare Function LcTcsetattr Lib "libc.so.6" Alias "tcsetattr" (fd As Integer, action As Integer, termios As Byte()) As Integer
@@ -34,6 +34,7 @@ Module SignController
     Private Const FIONREAD As ULong = &H541BUL
     Private Const Ident As String = "STM32_V1"
     Private Const MaxAudioCode As Integer = 23    ' Chr(19)..Chr(23): 16000..256000 blocks of 32 bytes
+    Private Const Patience As Integer = 5000      ' ms of silence that end a transfer
 
     Private master As Integer
     Private slave As Integer
@@ -101,21 +102,22 @@ Module SignController
             Case "FSVAMATEXTO"             ' 128-byte frames, "AC" each, until a COMOFF frame
                 Send(Ident)
                 Dim got As New List(Of Byte())
+                Dim f As Byte()
                 Do
-                    Dim f As Byte() = ReceiveExact(128, 10000)
+                    f = ReceiveExact(128, Patience)
                     If f Is Nothing OrElse IsComOff(f) Then Exit Do
                     got.Add(f)
                     Send("AC")
                 Loop
                 frames = got
-                Log(cmd & ": keeps " & frames.Count & " frames")
+                Log(cmd & ": keeps " & frames.Count & " frames" & If(f Is Nothing, " (no COMOFF frame came)", ""))
             Case "FSVAMATREAD"             ' frame count (high byte first), then a frame per "AC"
                 Send(Ident & ChrW(frames.Count \ 256) & ChrW(frames.Count Mod 256))
                 Dim sent As Integer = 0
                 For Each f In frames
                     Send(f)
-                    If Not Acked() Then Exit For
                     sent += 1
+                    If Not Acked(sent = frames.Count) Then Exit For
                 Next
                 Log(cmd & ": sent " & sent & " of " & frames.Count & " frames")
             Case "FSVAMAERAST"             ' "AC" when the erase starts, "AC" when done, then a COMOFF frame
@@ -131,13 +133,12 @@ Module SignController
                 frames.Clear()
                 Thread.Sleep(1000)
                 Send("AC")
-                ReceiveExact(128, 5000)
-                Log(cmd & ": message memory erased")
+                Log(cmd & ": message memory erased" & If(ReceiveExact(128, Patience) Is Nothing, " (no COMOFF frame came)", ""))
             Case "FSVAMAVOICE"             ' 32-byte blocks, "AC" each ("ER" when full), until COMOFF (33 bytes)
                 Send(Ident)
                 Dim mem As New IO.MemoryStream
                 Do
-                    Dim b As Byte() = ReceiveExact(32, 10000)
+                    Dim b As Byte() = ReceiveExact(32, Patience)
                     If b Is Nothing Then Exit Do
                     If IsComOff(b) Then ReceiveExact(1, 300) : Exit Do
                     If mem.Length + 32 > Blocks(MaxAudioCode) * 32L Then Send("ER") : Continue Do
@@ -161,8 +162,8 @@ Module SignController
                     Array.Fill(b, CByte(&HFF))   ' unwritten memory reads as erased flash
                     If k * 32 < audio.Length Then Array.Copy(audio, k * 32, b, 0, Math.Min(32, audio.Length - k * 32))
                     Send(b)
-                    If Not Acked() Then Exit For
                     sent += 1
+                    If Not Acked(sent = n) Then Exit For
                 Next
                 Log(cmd & ": sent " & sent & " of " & n & " audio blocks")
             Case Else
@@ -179,10 +180,14 @@ Module SignController
         Return latin1.GetString(b, 0, 6) = "COMOFF"
     End Function
 
-    ' "AC" goes on; anything else ("CCCCC" cancels) or silence stops the transfer.
-    Private Function Acked() As Boolean
-        Dim r As Byte() = ReceiveExact(2, 20000)
-        Return r IsNot Nothing AndAlso latin1.GetString(r) = "AC"
+    ' "AC" goes on; anything else ("CCCCC" cancels) or silence stops the transfer. The "AC" after
+    ' the last frame is only waited for a moment: MSGloader.Leer calls DiscardOutBuffer right
+    ' after writing it, which on a pty can throw it away.
+    Private Function Acked(last As Boolean) As Boolean
+        Dim r As Byte() = ReceiveExact(2, If(last, 1000, Patience))
+        If r IsNot Nothing AndAlso latin1.GetString(r) = "AC" Then Return True
+        Log(If(r Is Nothing, "no answer", "got """ & latin1.GetString(r) & """") & " instead of ""AC""")
+        Return False
     End Function
 
     Private Sub Send(s As String)
