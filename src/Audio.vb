@@ -159,8 +159,8 @@ Public Class Audio
 
                 sr.Position = 0
                 ' VB "/" gives a Double that rounds on conversion: 100 bytes gives 100/32 + 1 =
-                ' 4.125, so 4. A result above 65535 throws OverflowException.
-                Dim semitramas As UInt16 = sr.Length / 32 + 1
+                ' 4.125, so 4.
+                Dim semitramas As Integer = sr.Length / 32 + 1
                 ReDim Preserve bytes(semitramas * 32)
 
                 bytes = reader.ReadBytes(sr.Length)
@@ -360,7 +360,7 @@ Public Class Audio
                                         Return largocabeceraok
                                 End Select
                                 ProgressBar.Maximum = Cantidad
-                                ReDim Preserve bytes(Cantidad * 32)
+                                ReDim Preserve bytes(Cantidad * 32 - 1)
                                 Exit For
 
                             End If

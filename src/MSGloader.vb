@@ -329,7 +329,7 @@ out:            SerialPort.Write(BytesOut, 0, 128)
                 Exit Function
             End If
             If Not MSGS Is Nothing Then Array.Clear(MSGS, 0, MSGS.Length)
-            ReDim MSGS(0)
+            ReDim MSGS(-1)
             Stat.Text = String12.Text
             Me.Refresh()
             Dim cancelTiming As Date
@@ -383,7 +383,7 @@ out:            SerialPort.Write(BytesOut, 0, 128)
                 ReDim Preserve MSGS(num)
                 'Parte A
                 MSGS(num).Titulo = readbyte
-                For i As Long = 0 To 9
+                For i As Long = 0 To 7
                     If Inbuffer(i * 10 + 20) = &HFF Then
                         Exit For
                     Else
@@ -398,7 +398,7 @@ out:            SerialPort.Write(BytesOut, 0, 128)
                 MSGS(num).Velocidad = Inbuffer(101)
                 MSGS(num).Brillo = Inbuffer(102)
                 'Parte B
-                For i As Long = 0 To 9
+                For i As Long = 0 To 7
                     If Inbuffer(i * 10 + 20 + 128) = &HFF Then
                         Exit For
                     Else
@@ -689,7 +689,7 @@ out:        BytesOut(0) = &H43
                 SAVEFD.Filter = "All SmartSign   (*.SS2, *.SS3, *.SS4, *.SS5, *.SS6, *.SS8, *.SS9, *.SS10)|*.ss*|NORRATRA900 WE   (*.SS2)|*.SS2|NORRATRA900 NL   (*.SS3)|*.SS3|NORRATRA900 RU-PL   (*.SS4)|*.SS4|NORRATRA700 WE   (*.SS5)|*.SS5|NORRATRA700 NL   (*.SS6)|*.SS6|NORRATRA700 RU-PL   (*.SS7)|*.SS7|WELROVEL WE   (*.SS8)|*.SS8|WELROVEL NL   (*.SS9)|*.SS9|WELROVEL RU-PL   (*.SS10)|*.SS10"
                 If SAVEFD.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     Dim Bytes_OutFile As New IO.FileStream(SAVEFD.FileName, IO.FileMode.Create)
-                    For i As Long = 0 To MSGS.Length * 2
+                    For i As Long = 0 To MSGS.Length * 2 - 1
                         Bytes_OutFile.Write(DatosStr, i * 128, 128)
                         Dim Temp As String = ""
                         If Cancel_All = True Then

@@ -34,6 +34,35 @@ Public Module Helpers
         AlAbrir("MessageBoxForm", Sub(f) f.DialogResult = respuesta)
     End Sub
 
+    ' Contesta el proximo dialogo de fichero (Open o Save) con la ruta dada
+    Public Sub ElegirFichero(ByVal ruta As String)
+        AlAbrir("DialogForm", Sub(f)
+                                  Dim c As Control() = Todos(f).ToArray()
+                                  c.OfType(Of ComboBox)().First(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown).Text = ruta
+                                  c.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                              End Sub)
+    End Sub
+
+    Private Iterator Function Todos(ByVal c As Control) As IEnumerable(Of Control)
+        For Each h As Control In c.Controls
+            Yield h
+            For Each n As Control In Todos(h)
+                Yield n
+            Next
+        Next
+    End Function
+
+    ' Procesa los eventos de la interfaz hasta que se cumpla la condicion (como mucho segundos)
+    Public Function EsperarA(ByVal condicion As Func(Of Boolean), ByVal segundos As Integer) As Boolean
+        Dim fin As Date = Now.AddSeconds(segundos)
+        Do Until condicion()
+            If Now > fin Then Return False
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
     ' Procesa los eventos de la interfaz durante ms milisegundos
     Public Sub Esperar(ByVal ms As Integer)
         Dim fin As Date = Now.AddMilliseconds(ms)

@@ -1,0 +1,158 @@
+Imports System.Runtime.Serialization.Formatters.Binary
+
+' Los dialogos Messages (MSGloader) y Audio contra el sustituto del controlador del cartel
+Public Class DeviceTests
+
+    Private Shared ReadOnly Dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "smartsign2-tests")
+
+    Private Shared Function Fichero(ByVal nombre As String) As String
+        IO.Directory.CreateDirectory(Dir)
+        Return IO.Path.Combine(Dir, nombre)
+    End Function
+
+    Private Shared Function Leer(ByVal ruta As String) As Editor.Mensaje()
+        Using s As New IO.FileStream(ruta, IO.FileMode.Open)
+            Return CType(New BinaryFormatter().Deserialize(s), Editor.Mensaje())
+        End Using
+    End Function
+
+    Private Shared Sub Guardar(ByVal ruta As String, ByVal m() As Editor.Mensaje)
+        Using s As New IO.FileStream(ruta, IO.FileMode.Create)
+            Call New BinaryFormatter().Serialize(s, m)
+        End Using
+    End Sub
+
+    ' El cuadro Messages abierto, con el cartel encontrado
+    Private Shared Function Mensajes() As MSGloader
+        Dim f As New MSGloader
+        f.Show()
+        Assert.True(EsperarA(Function() f.Button3.Enabled, 20), "cartel no encontrado")
+        Return f
+    End Function
+
+    ' Lee los mensajes del cartel y los guarda como .ss2
+    Private Shared Function LeerDelCartel(ByVal f As MSGloader, ByVal ruta As String) As Editor.Mensaje()
+        IO.File.Delete(ruta)
+        Assert.True(EsperarA(Function() f.Button3.Enabled, 20))
+        ElegirFichero(ruta)
+        f.Button3.PerformClick()
+        Assert.Equal(f.String19.Text, f.Stat.Text)
+        Return Leer(ruta)
+    End Function
+
+    Private Shared Function Linea(ByVal s As String) As String
+        Return If(s, "").TrimEnd(" "c, ChrW(1))
+    End Function
+
+    <Fact>
+    Public Sub Dos_mensajes_enviados_al_cartel_vuelven_iguales()
+        Dim enviados(1) As Editor.Mensaje
+        enviados(0) = New Editor.Mensaje With {.Titulo = "BILBAO", .Lines = {"BILBAO", "ABANDO", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, "ATRAS"}, .MScroll = 1, .Velocidad = 10, .Brillo = 200, .MScrollF = 2, .VelocidadF = 150, .BrilloF = 100}
+        enviados(1) = New Editor.Mensaje With {.Titulo = "LLENO", .Lines = Enumerable.Range(0, 16).Select(Function(i) ("LINEA " & i).PadRight(10)).ToArray(), .MScroll = 2, .Velocidad = 200, .Brillo = 50, .MScrollF = 1, .VelocidadF = 20, .BrilloF = 60}
+        Dim ss As String = Fichero("dos.ss2")
+        Guardar(ss, enviados)
+        Dim f As MSGloader = Mensajes()
+        ElegirFichero(ss)
+        f.Button1.PerformClick()
+        f.Button2.PerformClick()
+        Assert.Equal(f.String6.Text, f.Stat.Text)
+        Dim leidos() As Editor.Mensaje = LeerDelCartel(f, Fichero("leidos.ss2"))
+        Assert.Equal(2, leidos.Length)
+        For i As Integer = 0 To 1
+            Assert.Equal(enviados(i).Titulo, leidos(i).Titulo.TrimEnd())
+            Assert.Equal(16, leidos(i).Lines.Length)
+            For n As Integer = 0 To 15
+                Assert.Equal(Linea(If(n < enviados(i).Lines.Length, enviados(i).Lines(n), Nothing)), Linea(leidos(i).Lines(n)))
+            Next
+            Assert.Equal(enviados(i).MScroll, leidos(i).MScroll)
+            Assert.Equal(enviados(i).Velocidad, leidos(i).Velocidad)
+            Assert.Equal(enviados(i).Brillo, leidos(i).Brillo)
+            Assert.Equal(enviados(i).MScrollF, leidos(i).MScrollF)
+            Assert.Equal(enviados(i).VelocidadF, leidos(i).VelocidadF)
+            Assert.Equal(enviados(i).BrilloF, leidos(i).BrilloF)
+        Next
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Borrar_el_cartel_y_leerlo_no_da_ningun_mensaje()
+        Dim f As MSGloader = Mensajes()
+        Contestar(DialogResult.Yes)
+        f.Button4.PerformClick()
+        Assert.Equal(f.String11.Text, f.Stat.Text)
+        Assert.Empty(LeerDelCartel(f, Fichero("vacio.ss2")))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Las_tramas_de_un_mensaje_conocido()
+        Dim ss As String = Fichero("uno.ss5")
+        Guardar(ss, {New Editor.Mensaje With {.Titulo = "TITULO", .Lines = {"BILBAO", "IRUN"}, .MScroll = 1, .Velocidad = 10, .Brillo = 200, .MScrollF = 2, .VelocidadF = 150, .BrilloF = 100}})
+        Dim f As MSGloader = Mensajes()
+        ElegirFichero(ss)
+        f.Button1.PerformClick()
+        Dim bin As String = Fichero("tramas.bin")
+        ElegirFichero(bin)
+        f.Button5.PerformClick()
+        Dim b() As Byte = IO.File.ReadAllBytes(bin)
+        Assert.Equal(256, b.Length)
+        Assert.Equal("TITULO              BILBAO    IRUN      ", Text.Encoding.ASCII.GetString(b, 0, 40))
+        Assert.All(b.Skip(40).Take(60), Sub(x) Assert.Equal(0, x))
+        Assert.Equal({1, 10, 200}, b.Skip(100).Take(3).Select(Function(x) CInt(x)))
+        Assert.All(b.Skip(103).Take(23), Sub(x) Assert.Equal(&HFF, x))
+        Dim suma As Integer = b.Take(126).Sum(Function(x) CInt(x))
+        Assert.Equal(suma, b(126) * 256 + b(127))
+        ' Trama B: sin lineas traseras; su suma sigue la de la trama A
+        Assert.Equal("TITULO              ", Text.Encoding.ASCII.GetString(b, 128, 20))
+        Assert.Equal({2, 150, 100}, b.Skip(228).Take(3).Select(Function(x) CInt(x)))
+        Assert.Equal(suma + b.Skip(128).Take(126).Sum(Function(x) CInt(x)), b(254) * 256 + b(255))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub La_memoria_de_audio_escrita_vuelve_igual()
+        Dim voz(99 * 32 - 1) As Byte
+        Call New Random(3).NextBytes(voz)
+        Dim mem As String = Fichero("voz.mem")
+        IO.File.WriteAllBytes(mem, voz)
+        Dim f As New Audio
+        f.Show()
+        Assert.True(EsperarA(Function() f.Button3.Enabled, 20), "cartel no encontrado")
+        ElegirFichero(mem)
+        f.Button1.PerformClick()
+        Assert.True(EsperarA(Function() f.Button2.Enabled, 20))
+        f.Button2.PerformClick()
+        Assert.Equal(f.String7.Text, f.Stat.Text)
+        Dim leida As String = Fichero("leida.mem")
+        IO.File.Delete(leida)
+        Assert.True(EsperarA(Function() f.Button3.Enabled, 20))
+        ElegirFichero(leida)
+        f.Button3.PerformClick() ' 16000 bloques: unos minutos a traves del pty
+        Dim b() As Byte = IO.File.ReadAllBytes(leida)
+        Assert.Equal(16000 * 32, b.Length)
+        Assert.Equal(voz, b.Take(voz.Length).ToArray())
+        Assert.All(b.Skip(voz.Length), Sub(x) Assert.Equal(&HFF, x))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Sin_cartel_los_botones_de_transferencia_siguen_apagados()
+        ' Se retira el enlace del sustituto mientras el cuadro busca el cartel
+        Dim enlaces() As String = IO.Directory.GetFiles("/dev", "ttyUSB*")
+        For Each e As String In enlaces
+            IO.File.Move(e, "/dev/fuera-" & IO.Path.GetFileName(e))
+        Next
+        Try
+            Dim f As New MSGloader
+            f.Show()
+            Assert.True(EsperarA(Function() f.Stat.Text = f.String8.Text, 20))
+            Assert.False(f.Button2.Enabled Or f.Button3.Enabled Or f.Button4.Enabled)
+            f.Close()
+        Finally
+            For Each e As String In enlaces
+                IO.File.Move("/dev/fuera-" & IO.Path.GetFileName(e), e)
+            Next
+        End Try
+    End Sub
+
+End Class
