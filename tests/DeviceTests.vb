@@ -92,6 +92,7 @@ Public Class DeviceTests
         ElegirFichero(ss)
         f.Button1.PerformClick()
         Dim bin As String = Fichero("tramas.bin")
+        IO.File.Delete(bin)
         ElegirFichero(bin)
         f.Button5.PerformClick()
         Dim b() As Byte = IO.File.ReadAllBytes(bin)
