@@ -39,8 +39,8 @@ Public Class Main
                     ' The last four characters hold the extension, so ".ss10" needs its own
                     ' five-character test. For "C:\x\a.ss10", the last four characters are "ss10",
                     ' which matches no four-character pattern, while Mid(s, Length - 4, 5) gives
-                    ' ".ss10".
-                    If Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss2" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss3" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss4" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss5" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss6" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss7" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss8" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss9" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 4, 5) = ".ss10" Then
+                    ' ".ss10". Shorter arguments are skipped, as Mid needs a start of 1 or more.
+                    If CommandLineItems(X).Length > 4 AndAlso (Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss2" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss3" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss4" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss5" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss6" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss7" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss8" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 3, 4) = ".ss9" Or Mid(CommandLineItems(X), CommandLineItems(X).Length - 4, 5) = ".ss10") Then
                         FileToOpen = CommandLineItems(X)
                         If System.IO.File.Exists(FileToOpen) Then
                             StartUpOpen(FileToOpen)
