@@ -2,12 +2,7 @@ Public Class FormsTests
 
     ' Los botones visibles de un control y de sus hijos
     Private Shared Function Botones(ByVal c As Control) As IEnumerable(Of Control)
-        Dim r As New List(Of Control)
-        For Each h As Control In c.Controls
-            If h.Visible AndAlso TypeOf h Is ButtonBase Then r.Add(h)
-            r.AddRange(Botones(h))
-        Next
-        Return r
+        Return Todos(c).Where(Function(h) h.Visible AndAlso TypeOf h Is ButtonBase).ToList()
     End Function
 
     <Theory>

@@ -43,7 +43,8 @@ Public Module Helpers
                               End Sub)
     End Sub
 
-    Private Iterator Function Todos(ByVal c As Control) As IEnumerable(Of Control)
+    ' Los controles de c y de sus hijos
+    Public Iterator Function Todos(ByVal c As Control) As IEnumerable(Of Control)
         For Each h As Control In c.Controls
             Yield h
             For Each n As Control In Todos(h)
@@ -62,15 +63,6 @@ Public Module Helpers
         Loop
         Return True
     End Function
-
-    ' Procesa los eventos de la interfaz durante ms milisegundos
-    Public Sub Esperar(ByVal ms As Integer)
-        Dim fin As Date = Now.AddMilliseconds(ms)
-        Do While Now < fin
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-    End Sub
 
     ' El formulario principal, tal como lo crea My.Application, mostrado
     Public Function NuevoMain() As Main
