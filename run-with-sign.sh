@@ -12,6 +12,7 @@ else
   if [ ! -f "$exe" ]; then echo "$exe missing: run  dotnet build $here/src" >&2; exit 1; fi
   cmd=(mono "$exe" "$@")
 fi
+export PATH="$here/stubs:$PATH"   # hh.exe, the help viewer's stand-in
 . "$here/stubs/sign.sh"
 sign_start || exit 1
 trap sign_stop EXIT
