@@ -12,8 +12,10 @@ Public Class LangConf
 
     ''' <summary>
     ''' Stores the language, switches the UI culture and brings the main window back in it: a new
-    ''' Main is shown and becomes the application's main form, then the old one closes with
-    ''' ChangeLang set so that Main_FormClosing does not call End. Open editors close with it.
+    ''' Main is shown and becomes the application's main form, and the old one gets ChangeLang set
+    ''' so that Main_FormClosing does not call End. The old one closes, with its editors, once this
+    ''' dialog is gone (Main.IdiomaToolStripMenuItem_Click): a form that a modal dialog disables
+    ''' ignores Close under Mono.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim codigo As String = Codigos(ComboBox1.SelectedIndex)
@@ -32,7 +34,6 @@ Public Class LangConf
         My.Application.ApplicationContext.MainForm = nuevo
         If anterior IsNot Nothing Then
             anterior.ChangeLang = True
-            anterior.Close()
         End If
     End Sub
 End Class

@@ -271,6 +271,8 @@ Public Class Main
     Private Sub IdiomaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IdiomaToolStripMenuItem.Click
         Dim IdiomaBox As New LangConf
         IdiomaBox.ShowDialog(Me)
+        ' LangConf sets ChangeLang when the language changes: the new Main is open by now
+        If ChangeLang Then Me.Close()
 
     End Sub
 

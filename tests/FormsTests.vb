@@ -35,6 +35,7 @@ Public Class FormsTests
     Public Sub El_cambio_de_idioma_deja_un_Main_en_espanol_y_el_proceso_sigue()
         SmartSign2.My.Settings.LNG = "en"
         Dim m As Main = NuevoMain()
+        NuevoEditor(m, NORRATRA.CARTEL.NORRATRA900, NORRATRA.IDIOMA.WE)
         AlAbrir("LangConf", Sub(f)
                                 CType(f, LangConf).ComboBox1.SelectedIndex = 1
                                 CType(f, LangConf).Button1.PerformClick()
