@@ -123,10 +123,13 @@ Public Class CartelConf
     ''' </summary>
     Private Sub Control_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackBar1.Enter, TrackBar2.Enter, TextBox1.Enter, TextBox2.Enter
         If Not AvisoModificar Then
+            AvisoModificar = True
             Dim resp As MsgBoxResult
             resp = MsgBox(My.Resources.Strings.CartelconfMsgboxNoresponsable, MsgBoxStyle.YesNo)
+            ' A click that brought the warning grabs the mouse for this control once it returns
+            ' (Mono), so the next click would not reach Cancel or OK: the grab is let go after it.
+            BeginInvoke(New MethodInvoker(Sub() CType(sender, Windows.Forms.Control).Capture = False))
             If resp = MsgBoxResult.Yes Then
-                AvisoModificar = True
                 CType(sender, Windows.Forms.Control).Select()
             Else
                 GroupBox1.Enabled = False

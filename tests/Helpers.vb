@@ -5,17 +5,18 @@ Imports System.Reflection
 ' Ayudas de las pruebas: contestar los cuadros modales que abre el programa
 Public Module Helpers
 
-    ' El programa lee sus tablas de caracteres junto al ejecutable, que en las pruebas es el del test host
+    ' El programa lee sus tablas de caracteres y su ayuda junto al ejecutable, que en las pruebas es el del test host
     Sub New()
         Dim origen As String = IO.Path.GetDirectoryName(New Uri(GetType(Main).Assembly.CodeBase).LocalPath)
         Dim destino As String = IO.Path.GetDirectoryName(Application.ExecutablePath)
-        For Each f As String In {"charsWE.h", "convertWE.h"}
+        For Each f As String In {"charsWE.h", "convertWE.h", "SmartSign2.chm"}
             IO.File.Copy(IO.Path.Combine(origen, f), IO.Path.Combine(destino, f), True)
         Next
     End Sub
 
-    ' Cuando se abra un formulario modal cuyo tipo se llama typeName, ejecuta accion sobre el (una vez)
-    Public Sub AlAbrir(ByVal typeName As String, ByVal accion As Action(Of Form))
+    ' Cuando se abra un formulario modal cuyo tipo se llama typeName, ejecuta accion sobre el (una vez);
+    ' el temporizador devuelto se para entonces
+    Public Function AlAbrir(ByVal typeName As String, ByVal accion As Action(Of Form)) As Timer
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
@@ -27,12 +28,13 @@ Public Module Helpers
                                Next
                            End Sub
         t.Start()
-    End Sub
+        Return t
+    End Function
 
     ' Contesta el proximo MsgBox con la respuesta dada
-    Public Sub Contestar(ByVal respuesta As DialogResult)
-        AlAbrir("MessageBoxForm", Sub(f) f.DialogResult = respuesta)
-    End Sub
+    Public Function Contestar(ByVal respuesta As DialogResult) As Timer
+        Return AlAbrir("MessageBoxForm", Sub(f) f.DialogResult = respuesta)
+    End Function
 
     ' Contesta el proximo dialogo de fichero (Open o Save) con la ruta dada
     Public Sub ElegirFichero(ByVal ruta As String)

@@ -61,19 +61,25 @@ Public Class PrintOptionsTests
         Dim s As SmartSign2.My.MySettings = SmartSign2.My.Settings
         Dim vscroll As Integer = s.VSCROLL
         Dim m As Main = NuevoMain()
-        Dim vistos As String = "", bloqueado As Boolean
+        Dim vistos As String = "", bloqueado, avisoRepetido As Boolean
         Try
             NORRATRA.SetCartel(NORRATRA.CARTEL.NORRATRA900)
-            ' Cancel: BRISA elegido y No al aviso, que deja bloqueados brillo y velocidades
+            ' Cancel: BRISA elegido y No al aviso, que deja bloqueados brillo y velocidades; el foco
+            ' vuelve luego al campo (como en Mono al pulsar Cancel) sin que el aviso vuelva
             Opciones(m, Sub(c)
                             vistos = c.rbNorratra900.Checked & " " & c.TextBox1.Text
                             c.rbBrisa.Checked = True
                             Contestar(DialogResult.No)
                             c.TrackBar1.Focus()
+                            Dim otroAviso As Timer = Contestar(DialogResult.No)
+                            c.ActiveControl = c.TrackBar1
+                            avisoRepetido = Not otroAviso.Enabled
+                            otroAviso.Stop()
                             bloqueado = Not c.TextBox1.CanFocus
                             c.Button2.PerformClick()
                         End Sub)
             Assert.Equal("True " & vscroll, vistos)
+            Assert.False(avisoRepetido)
             Assert.True(bloqueado)
             Assert.Equal(NORRATRA.CARTEL.NORRATRA900, CType(s.CARTEL, NORRATRA.CARTEL))
             ' OK: BRISA y, tras Yes al aviso, otra velocidad de scroll; un editor nuevo las usa
