@@ -164,6 +164,7 @@ Public Class Audio
                 ReDim Preserve bytes(semitramas * 32)
 
                 bytes = reader.ReadBytes(sr.Length)
+                ProgressBar.Maximum = bytes.Length
                 Stat.Text = String3.Text
 
                 ProgressBar.Style = ProgressBarStyle.Marquee

@@ -222,6 +222,7 @@ Public Class MSGloader
                 SerialPort.DiscardInBuffer()
                 Stat.Text = String5.Text
                 Me.Refresh()
+                ProgressBar.Maximum = MSGS.Length * 2
                 For i As Long = 1 To MSGS.Length * 2
                     SerialPort.Write(DatosStr, (i - 1) * 128, 128)
                     Temp = ""
@@ -305,6 +306,8 @@ out:            SerialPort.Write(BytesOut, 0, 128)
             Dim counter As Double = 0
             Dim read As Double = 0
             Dim readbyte As String = ""
+            ' The messages read; MSGS keeps the ones loaded with Button1, whose frames Grabar sends
+            Dim MSGS() As Editor.Mensaje
             If SerialPort.IsOpen Then SerialPort.Close()
             SerialPort.PortName = PuertoSerie
             SerialPort.Open()
@@ -689,6 +692,7 @@ out:        BytesOut(0) = &H43
                 SAVEFD.Filter = "All SmartSign   (*.SS2, *.SS3, *.SS4, *.SS5, *.SS6, *.SS8, *.SS9, *.SS10)|*.ss*|NORRATRA900 WE   (*.SS2)|*.SS2|NORRATRA900 NL   (*.SS3)|*.SS3|NORRATRA900 RU-PL   (*.SS4)|*.SS4|NORRATRA700 WE   (*.SS5)|*.SS5|NORRATRA700 NL   (*.SS6)|*.SS6|NORRATRA700 RU-PL   (*.SS7)|*.SS7|WELROVEL WE   (*.SS8)|*.SS8|WELROVEL NL   (*.SS9)|*.SS9|WELROVEL RU-PL   (*.SS10)|*.SS10"
                 If SAVEFD.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     Dim Bytes_OutFile As New IO.FileStream(SAVEFD.FileName, IO.FileMode.Create)
+                    ProgressBar.Maximum = MSGS.Length * 2
                     For i As Long = 0 To MSGS.Length * 2 - 1
                         Bytes_OutFile.Write(DatosStr, i * 128, 128)
                         Dim Temp As String = ""

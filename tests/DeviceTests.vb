@@ -40,6 +40,22 @@ Public Class DeviceTests
         Return Leer(ruta)
     End Function
 
+    ' Lee la memoria de audio del cartel y la guarda en ruta (16000 bloques: unos minutos a traves del pty)
+    Private Shared Function LeerAudio(ByVal f As Audio, ByVal ruta As String) As Byte()
+        IO.File.Delete(ruta)
+        Assert.True(EsperarA(Function() f.Button3.Enabled, 20))
+        ElegirFichero(ruta)
+        f.Button3.PerformClick()
+        Return IO.File.ReadAllBytes(ruta)
+    End Function
+
+    ' Pulsa el boton; un cuadro de error que abra se cierra, para que la prueba falle sin quedarse esperando
+    Private Shared Sub Pulsar(ByVal b As Button)
+        Dim cuadro As Timer = Contestar(DialogResult.OK)
+        b.PerformClick()
+        cuadro.Stop()
+    End Sub
+
     Private Shared Function Linea(ByVal s As String) As String
         Return If(s, "").TrimEnd(" "c, ChrW(1))
     End Function
@@ -72,6 +88,37 @@ Public Class DeviceTests
             Assert.Equal(enviados(i).BrilloF, leidos(i).BrilloF)
         Next
         f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Tras_leer_el_cartel_se_envian_y_guardan_las_tramas_del_fichero_abierto()
+        ' El cartel guarda un mensaje; se abre un fichero de tres y se lee el cartel antes de enviarlo
+        Dim uno As String = Fichero("un-mensaje.ss2"), tres As String = Fichero("tres.ss2")
+        Guardar(uno, {New Editor.Mensaje With {.Titulo = "UNO", .Lines = {"BILBAO"}}})
+        Guardar(tres, Enumerable.Range(1, 3).Select(Function(i) New Editor.Mensaje With {.Titulo = "MENSAJE " & i, .Lines = {"LINEA " & i}}).ToArray())
+        Dim f As MSGloader = Mensajes()
+        Try ' un cuadro que quedara abierto seguiria buscando el cartel en el puerto
+            ElegirFichero(uno)
+            f.Button1.PerformClick()
+            f.Button2.PerformClick()
+            ElegirFichero(tres)
+            f.Button1.PerformClick()
+            Assert.Single(LeerDelCartel(f, Fichero("leido.ss2")))
+            Assert.True(EsperarA(Function() f.Button2.Enabled, 20))
+            Pulsar(f.Button2)
+            Assert.Equal(f.String6.Text, f.Stat.Text)
+            Dim bin As String = Fichero("tramas-tres.bin")
+            IO.File.Delete(bin)
+            ElegirFichero(bin)
+            Pulsar(f.Button5)
+            Dim b() As Byte = IO.File.ReadAllBytes(bin)
+            Assert.Equal(6 * 128, b.Length)
+            Assert.Equal("MENSAJE 3", Text.Encoding.ASCII.GetString(b, 4 * 128, 9))
+            Dim enElCartel = LeerDelCartel(f, Fichero("releido.ss2")).Select(Function(m) m.Titulo.TrimEnd())
+            Assert.Equal({"MENSAJE 1", "MENSAJE 2", "MENSAJE 3"}, enElCartel)
+        Finally
+            f.Close()
+        End Try
     End Sub
 
     <Fact>
@@ -116,24 +163,33 @@ Public Class DeviceTests
         Call New Random(3).NextBytes(voz)
         Dim mem As String = Fichero("voz.mem")
         IO.File.WriteAllBytes(mem, voz)
+        Dim grande(700 * 32 - 1) As Byte
+        Call New Random(4).NextBytes(grande)
+        Dim memGrande As String = Fichero("grande.mem")
+        IO.File.WriteAllBytes(memGrande, grande)
         Dim f As New Audio
         f.Show()
-        Assert.True(EsperarA(Function() f.Button3.Enabled, 20), "cartel no encontrado")
-        ElegirFichero(mem)
-        f.Button1.PerformClick()
-        Assert.True(EsperarA(Function() f.Button2.Enabled, 20))
-        f.Button2.PerformClick()
-        Assert.Equal(f.String7.Text, f.Stat.Text)
-        Dim leida As String = Fichero("leida.mem")
-        IO.File.Delete(leida)
-        Assert.True(EsperarA(Function() f.Button3.Enabled, 20))
-        ElegirFichero(leida)
-        f.Button3.PerformClick() ' 16000 bloques: unos minutos a traves del pty
-        Dim b() As Byte = IO.File.ReadAllBytes(leida)
-        Assert.Equal(16000 * 32, b.Length)
-        Assert.Equal(voz, b.Take(voz.Length).ToArray())
-        Assert.All(b.Skip(voz.Length), Sub(x) Assert.Equal(&HFF, x))
-        f.Close()
+        Try
+            Assert.True(EsperarA(Function() f.Button3.Enabled, 20), "cartel no encontrado")
+            ElegirFichero(mem)
+            f.Button1.PerformClick()
+            Assert.True(EsperarA(Function() f.Button2.Enabled, 20))
+            f.Button2.PerformClick()
+            Assert.Equal(f.String7.Text, f.Stat.Text)
+            ' Se abre un fichero de mas de 16000 bytes, se lee el cartel y luego se escribe ese fichero
+            ElegirFichero(memGrande)
+            f.Button1.PerformClick()
+            Dim b() As Byte = LeerAudio(f, Fichero("leida.mem"))
+            Assert.Equal(16000 * 32, b.Length)
+            Assert.Equal(voz, b.Take(voz.Length).ToArray())
+            Assert.All(b.Skip(voz.Length), Sub(x) Assert.Equal(&HFF, x))
+            Assert.True(EsperarA(Function() f.Button2.Enabled, 20))
+            Pulsar(f.Button2)
+            Assert.Equal(f.String7.Text, f.Stat.Text)
+            Assert.Equal(grande, LeerAudio(f, Fichero("leida-grande.mem")).Take(grande.Length).ToArray())
+        Finally
+            f.Close()
+        End Try
     End Sub
 
     <Fact>
