@@ -30,22 +30,24 @@ Public Class DeviceTests
         Return f
     End Function
 
+    ' Pulsa el boton de lectura del cartel (Read from sign) y guarda lo leido en ruta
+    Private Shared Sub LeerA(ByVal boton As Button, ByVal ruta As String)
+        IO.File.Delete(ruta)
+        Assert.True(EsperarA(Function() boton.Enabled, 20))
+        ElegirFichero(ruta)
+        boton.PerformClick()
+    End Sub
+
     ' Lee los mensajes del cartel y los guarda como .ss2
     Private Shared Function LeerDelCartel(ByVal f As MSGloader, ByVal ruta As String) As Editor.Mensaje()
-        IO.File.Delete(ruta)
-        Assert.True(EsperarA(Function() f.Button3.Enabled, 20))
-        ElegirFichero(ruta)
-        f.Button3.PerformClick()
+        LeerA(f.Button3, ruta)
         Assert.Equal(f.String19.Text, f.Stat.Text)
         Return Leer(ruta)
     End Function
 
     ' Lee la memoria de audio del cartel y la guarda en ruta (16000 bloques: unos minutos a traves del pty)
     Private Shared Function LeerAudio(ByVal f As Audio, ByVal ruta As String) As Byte()
-        IO.File.Delete(ruta)
-        Assert.True(EsperarA(Function() f.Button3.Enabled, 20))
-        ElegirFichero(ruta)
-        f.Button3.PerformClick()
+        LeerA(f.Button3, ruta)
         Return IO.File.ReadAllBytes(ruta)
     End Function
 
