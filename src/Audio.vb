@@ -123,11 +123,12 @@ Public Class Audio
     ''' </summary>
     Private Function Grabar() As Boolean
         Dim savebtnstatus As Boolean = False
+        Dim sr As System.IO.FileStream = Nothing
         Try
 
             If System.IO.File.Exists(Archivo) Then
 
-                Dim sr As New System.IO.FileStream(Archivo, IO.FileMode.Open)
+                sr = New System.IO.FileStream(Archivo, IO.FileMode.Open)
                 Dim reader As New System.IO.BinaryReader(sr)
                 Dim filebytes As String = Convert.ToBase64String(reader.ReadBytes(sr.Length))
                 Dim dato As String = ""
@@ -158,12 +159,12 @@ Public Class Audio
                 End If
 
                 sr.Position = 0
-                ' VB "/" gives a Double that rounds on conversion: 100 bytes gives 100/32 + 1 =
-                ' 4.125, so 4.
-                Dim semitramas As Integer = sr.Length / 32 + 1
-                ReDim Preserve bytes(semitramas * 32)
+                ' The file is read into whole 32-byte blocks: 100 bytes give 4 blocks, the last
+                ' one padded with zeros.
+                Dim semitramas As Integer = Math.Ceiling(sr.Length / 32)
+                ReDim Preserve bytes(semitramas * 32 - 1)
 
-                bytes = reader.ReadBytes(sr.Length)
+                reader.Read(bytes, 0, sr.Length)
                 ProgressBar.Maximum = bytes.Length
                 Stat.Text = String3.Text
 
@@ -257,6 +258,7 @@ Public Class Audio
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             ' Runs on every path, including the early "Com Error" returns.
+            If sr IsNot Nothing Then sr.Close()
             FinGrabar()
         End Try
     End Function
@@ -308,10 +310,12 @@ Public Class Audio
     ''' after each one.
     ''' </summary>
     Private Function Leer() As Boolean
+        Dim sw As System.IO.FileStream = Nothing
         Try
             ' Created before the device is checked, so temp.tmp is emptied even when the read
-            ' fails.
-            Dim sw As New System.IO.FileStream(Fil, IO.FileMode.Create, IO.FileAccess.Write)
+            ' fails, and Button4 saves it only after this read succeeds.
+            Fichero_Leido = False
+            sw = New System.IO.FileStream(Fil, IO.FileMode.Create, IO.FileAccess.Write)
             Dim writer As New System.IO.BinaryWriter(sw)
             Dim dato As String = ""
             Dim largocabeceraok As Boolean = False
@@ -416,6 +420,7 @@ Public Class Audio
 
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
+            If sw IsNot Nothing Then sw.Close()
             FinLeer()
 
         End Try
@@ -499,7 +504,7 @@ Public Class Audio
 
                         SerialPort.Close()
 
-                        Stat.Text = String8.Text
+                        BeginInvoke(New MethodInvoker(Sub() Stat.Text = String8.Text))
                         Exit For
                     End If
                     PuertoSerie = ""
@@ -513,7 +518,7 @@ Public Class Audio
         If PuertoSerie = "" Then
 
             BkgWorker1.ReportProgress(0)
-            Stat.Text = String9.Text
+            BeginInvoke(New MethodInvoker(Sub() Stat.Text = String9.Text))
         End If
     End Sub
 

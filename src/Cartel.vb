@@ -125,7 +125,11 @@ coloreaimagen:
         End If
 
 
+        graphic.Dispose()
+        MiColor.Dispose()
+        Dim Anterior As Image = Me.PictureBox1.Image
         Me.PictureBox1.Image = MatrizImagen ' Muestra el resultado
+        If Not Anterior Is Nothing Then Anterior.Dispose()
     End Sub
 
 
@@ -161,7 +165,8 @@ coloreaimagen:
                     GoTo salir
                 End If
                 char_valor = AscW(Linea(lin).Chars(car))
-                ' Codes 256 to 511 are folded down by 256.
+                ' Codes 256 to 511 are folded down by 256; a code past the glyph table is a
+                ' missing glyph.
                 If char_valor > 255 Then
                     char_valor -= 256
                 End If
@@ -169,7 +174,7 @@ coloreaimagen:
                 If char_valor = 0 Then 'El final de linea se rellena de espacios? si/no
                     GoTo salir
                 Else
-                    If Not CharCartel(char_valor) Is Nothing Then
+                    If char_valor < CharCartel.Length AndAlso Not CharCartel(char_valor) Is Nothing Then
                         For i As Integer = 0 To 5
                             ' Matriz grows by one slot for each column.
                             ReDim Preserve Matriz(cont)

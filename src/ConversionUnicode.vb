@@ -10,7 +10,7 @@ Public Class ConversionUnicode
         Dim CartelEquivalente As String
     End Structure
 
-    Public TablaUnicodeYCartel() As st_TablaUnicodeYCartel
+    Public TablaUnicodeYCartel(-1) As st_TablaUnicodeYCartel
 
 
     Public Sub New(ByVal idioma As NORRATRA.IDIOMA)
@@ -27,7 +27,7 @@ Public Class ConversionUnicode
         Dim valores As String
         ' The file name is the executable's folder plus "convert", the language suffix and ".h".
         ' If the English fallback is also missing, the read fails, the error is shown in a message
-        ' box and the table keeps whatever it held before.
+        ' box and the table stays empty: characters from &H80 convert to spaces.
         fich = System.IO.Path.GetDirectoryName(Application.ExecutablePath) & "\convert" & NORRATRA.FicheroIdioma(idioma) & ".h"
         If (System.IO.File.Exists(fich) = False) Then
             'si no estaba definida la tabla de conversión entre idiomas, cogemos la por defecto (inglés)

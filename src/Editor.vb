@@ -43,6 +43,16 @@ Partial Public Class Editor
         Dim MScrollF, VelocidadF, BrilloF As Integer ' Trasera
     End Structure
 
+    ' Un fichero .ssN solo trae mensajes: cualquier otro tipo que nombre se rechaza antes de crearlo
+    Public Class MensajeBinder
+        Inherits Runtime.Serialization.SerializationBinder
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            If typeName = GetType(Mensaje).FullName Then Return GetType(Mensaje)
+            If typeName = GetType(Mensaje()).FullName Then Return GetType(Mensaje())
+            Throw New Runtime.Serialization.SerializationException(typeName)
+        End Function
+    End Class
+
     Public Ruta As String = "" ' Ruta del fichero
     Public MensList() As Mensaje ' Lista de mensajes
     Public m_changed As Boolean ' True si la lista de mensajes ha cambiado
@@ -220,10 +230,12 @@ Partial Public Class Editor
                 Height = Height - 210
                 If Not PreviewMsg Is Nothing Then
                     Controls.Remove(PreviewMsg)
+                    PreviewMsg.Dispose()
                     PreviewMsg = Nothing
                 End If
                 If Not PreviewMsg1 Is Nothing Then
                     Controls.Remove(PreviewMsg1)
+                    PreviewMsg1.Dispose()
                     PreviewMsg1 = Nothing
                 End If
             End If
@@ -449,7 +461,7 @@ Partial Public Class Editor
         ' El fichero guarda el texto en la codificacion del cartel
         Dim stream As New IO.FileStream(Archivo, IO.FileMode.Open)
         Try
-            MensList = CType(New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Deserialize(stream), Mensaje())
+            MensList = CType(New Runtime.Serialization.Formatters.Binary.BinaryFormatter() With {.Binder = New MensajeBinder}.Deserialize(stream), Mensaje())
         Finally
             stream.Close()
         End Try

@@ -49,10 +49,14 @@ Public Class MSGloader
                         Archivo = .FileName
                         Dim stream As New IO.FileStream(Archivo, IO.FileMode.Open)
                         Dim formatter As New BinaryFormatter
-                        MSGS = CType(formatter.Deserialize(stream), Editor.Mensaje())
+                        formatter.Binder = New Editor.MensajeBinder
+                        Try
+                            MSGS = CType(formatter.Deserialize(stream), Editor.Mensaje())
+                        Finally
+                            stream.Close()
+                        End Try
                         ProgressBar.Value = 0
                         ProgressBar.Maximum = MSGS.Length * 2
-                        stream.Close()
                         Dim counter As Integer = 0
                         Dim Bytes(128) As Byte
                         Dim Cadena As String = ""
@@ -293,8 +297,9 @@ out:            SerialPort.Write(BytesOut, 0, 128)
         End Try
     End Sub
     Private Function Leer() As Boolean
+        Dim OutFile As IO.FileStream = Nothing
         Try
-            Dim OutFile As New IO.FileStream(Filtmp, IO.FileMode.Create, IO.FileAccess.Write)
+            OutFile = New IO.FileStream(Filtmp, IO.FileMode.Create, IO.FileAccess.Write)
             Dim formatter As New BinaryFormatter
             Dim temp As String = ""
             Dim ComOff As Boolean = False
@@ -430,6 +435,7 @@ out:        SerialPort.DiscardInBuffer()
             If SerialPort.IsOpen Then SerialPort.Close()
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
+            If OutFile IsNot Nothing Then OutFile.Close()
             FinLeer()
         End Try
     End Function
@@ -606,7 +612,7 @@ out:        BytesOut(0) = &H43
                             BkgWorker1.ReportProgress(1)
                             PuertoSerie = puertos(i)
                             SerialPort.Close()
-                            Stat.Text = String7.Text
+                            BeginInvoke(New MethodInvoker(Sub() Stat.Text = String7.Text))
                             Exit For
                         Else
                             PuertoSerie = ""
@@ -619,7 +625,7 @@ out:        BytesOut(0) = &H43
             Next
             If PuertoSerie = "" Then
                 BkgWorker1.ReportProgress(0)
-                Stat.Text = String8.Text
+                BeginInvoke(New MethodInvoker(Sub() Stat.Text = String8.Text))
             End If
         Catch ex As Exception
             If SerialPort.IsOpen Then SerialPort.Close()

@@ -122,6 +122,7 @@ Public Class Main
                 End Try
             End If
         End With
+        Me.Cursor = Cursors.Default()
 
     End Sub
 
@@ -221,6 +222,10 @@ Public Class Main
             If DOb.GetDataPresent(ObjTYpe) Then
                 FrmActivo.MensList(UB0) = CType(DOb.GetData(ObjTYpe), Editor.Mensaje)
                 FrmActivo.Refrescar_Lista()
+                If Me.Visible Then FrmActivo.m_changed = True
+            Else
+                ' Nothing to paste: the new slot goes again
+                ReDim Preserve FrmActivo.MensList(UB0 - 1)
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
@@ -339,6 +344,7 @@ Public Class Main
             ' previous one.
             intPosRTB = 0
         End If
+        prtFont.Dispose()
     End Sub
 
     Private Function RellenarDoc() As Boolean

@@ -44,6 +44,11 @@ Public Class CartelTests
         Assert.False(Encendido(c(0), 0, 3))
         Tick(c(0))
         Assert.True(Encendido(c(0), 0, 1))
+        ' Un caracter fuera de la tabla de letras del cartel se ve apagado
+        Assert.True(c(0).SetVisualizador({"A" & ChrW(8364) & "A"}, 2, 100))
+        Assert.True(Encendido(c(0), 0, 1))
+        Assert.False(Encendido(c(0), 6, 1))
+        Assert.True(Encendido(c(0), 12, 1))
         m.Close()
     End Sub
 

@@ -62,6 +62,23 @@ Public Class DeviceTests
         Return If(s, "").TrimEnd(" "c, ChrW(1))
     End Function
 
+    ' Para (STOP) o reanuda (CONT) el sustituto del controlador: parado, el cartel no contesta
+    Private Shared Sub Senal(ByVal senal As String)
+        Diagnostics.Process.Start("pkill", "-" & senal & " -f SignController.dll").WaitForExit()
+    End Sub
+
+    ' Reanuda el sustituto y le deja acabar la orden que recibio parado (espera 5 s una respuesta)
+    Private Shared Sub Reanudar()
+        Senal("CONT")
+        Dim fin As Date = Now.AddSeconds(6)
+        EsperarA(Function() Now > fin, 10)
+    End Sub
+
+    ' El fichero no lo tiene abierto nadie: se puede abrir para escribir
+    Private Shared Sub Libre(ByVal ruta As String)
+        IO.File.Open(ruta, IO.FileMode.Open, IO.FileAccess.ReadWrite).Close()
+    End Sub
+
     <Fact>
     Public Sub Dos_mensajes_enviados_al_cartel_vuelven_iguales()
         Dim enviados(1) As Editor.Mensaje
@@ -165,7 +182,7 @@ Public Class DeviceTests
         Call New Random(3).NextBytes(voz)
         Dim mem As String = Fichero("voz.mem")
         IO.File.WriteAllBytes(mem, voz)
-        Dim grande(700 * 32 - 1) As Byte
+        Dim grande(700 * 32 - 7) As Byte
         Call New Random(4).NextBytes(grande)
         Dim memGrande As String = Fichero("grande.mem")
         IO.File.WriteAllBytes(memGrande, grande)
@@ -189,8 +206,69 @@ Public Class DeviceTests
             Pulsar(f.Button2)
             Assert.Equal(f.String7.Text, f.Stat.Text)
             Assert.Equal(grande, LeerAudio(f, Fichero("leida-grande.mem")).Take(grande.Length).ToArray())
+            ' Tras una lectura cancelada, Guardar no da por buena la memoria a medio leer
+            Dim cancelar As New Timer With {.Interval = 200}
+            AddHandler cancelar.Tick, Sub()
+                                          If f.Stat.Text <> f.String12.Text Then Exit Sub
+                                          cancelar.Stop()
+                                          f.Button3.PerformClick()
+                                      End Sub
+            Dim parcial As String = Fichero("parcial.mem")
+            IO.File.Delete(parcial)
+            Assert.True(EsperarA(Function() f.Button3.Enabled, 20))
+            cancelar.Start()
+            f.Button3.PerformClick()
+            Assert.Equal(f.String13.Text, f.Stat.Text)
+            Dim guardar As Timer = ElegirFichero(parcial)
+            f.Button4.PerformClick()
+            guardar.Stop()
+            Assert.False(IO.File.Exists(parcial))
         Finally
             f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Si_el_cartel_no_contesta_los_ficheros_quedan_libres_y_la_busqueda_sigue()
+        ' Como .NET bajo el depurador: tocar un control desde el hilo de la busqueda lanza una excepcion
+        Control.CheckForIllegalCrossThreadCalls = True
+        Dim temp As String = IO.Path.GetDirectoryName(Application.ExecutablePath) & "\temp"
+        Dim mem As String = Fichero("callado.mem")
+        IO.File.WriteAllBytes(mem, New Byte(99) {})
+        Dim m As MSGloader = Nothing, a As Audio = Nothing
+        Try
+            m = Mensajes()
+            Assert.Equal(m.String7.Text, m.Stat.Text)
+            Senal("STOP")
+            m.Button3.PerformClick()
+            Assert.Equal("Com Error", m.Stat.Text)
+            Libre(temp & "1.tmp")
+            Assert.True(EsperarA(Function() m.Stat.Text = m.String8.Text, 20))
+            m.Close()
+            m = Nothing
+            Reanudar()
+            a = New Audio
+            a.Show()
+            Assert.True(EsperarA(Function() a.Button3.Enabled, 20), "cartel no encontrado")
+            Assert.Equal(a.String8.Text, a.Stat.Text)
+            Senal("STOP")
+            a.Button3.PerformClick()
+            Assert.Equal("Com Error", a.Stat.Text)
+            Libre(temp & ".tmp")
+            Assert.True(EsperarA(Function() a.Stat.Text = a.String9.Text, 20))
+            Reanudar()
+            ElegirFichero(mem)
+            a.Button1.PerformClick()
+            Assert.True(EsperarA(Function() a.Button2.Enabled, 20))
+            Senal("STOP")
+            a.Button2.PerformClick()
+            Assert.Equal("Com Error", a.Stat.Text)
+            Libre(mem)
+        Finally
+            Reanudar()
+            If m IsNot Nothing Then m.Close()
+            If a IsNot Nothing Then a.Close()
+            Control.CheckForIllegalCrossThreadCalls = False
         End Try
     End Sub
 

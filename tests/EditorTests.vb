@@ -90,6 +90,10 @@ Public Class EditorTests
         Escribir(origen, "A", "UNO", "", False)
         Escribir(origen, "B", "DOS", "", False)
         Dim destino As Editor = NuevoEditor(m, NORRATRA.CARTEL.NORRATRA900, NORRATRA.IDIOMA.WE)
+        ' Con texto en el portapapeles no se pega ningun mensaje
+        Clipboard.SetText("BILBAO")
+        m.PasteToolStripMenuItem.PerformClick()
+        Assert.Empty(destino.MensList)
         origen.Activate()
         Application.DoEvents()
         origen.Lista.Items(0).Selected = True
@@ -102,6 +106,7 @@ Public Class EditorTests
         Assert.Single(destino.MensList)
         Assert.Equal("A", destino.MensList(0).Titulo)
         Assert.Equal("UNO", destino.MensList(0).Lines(0))
+        Assert.True(destino.m_changed)
         m.Close()
     End Sub
 

@@ -37,13 +37,13 @@ Public Module Helpers
     End Function
 
     ' Contesta el proximo dialogo de fichero (Open o Save) con la ruta dada
-    Public Sub ElegirFichero(ByVal ruta As String)
-        AlAbrir("DialogForm", Sub(f)
+    Public Function ElegirFichero(ByVal ruta As String) As Timer
+        Return AlAbrir("DialogForm", Sub(f)
                                   Dim c As Control() = Todos(f).ToArray()
                                   c.OfType(Of ComboBox)().First(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown).Text = ruta
                                   c.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
                               End Sub)
-    End Sub
+    End Function
 
     ' Los controles de c y de sus hijos
     Public Iterator Function Todos(ByVal c As Control) As IEnumerable(Of Control)
