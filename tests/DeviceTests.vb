@@ -74,9 +74,12 @@ Public Class DeviceTests
         EsperarA(Function() Now > fin, 10)
     End Sub
 
-    ' El fichero no lo tiene abierto nadie: se puede abrir para escribir
-    Private Shared Sub Libre(ByVal ruta As String)
-        IO.File.Open(ruta, IO.FileMode.Open, IO.FileAccess.ReadWrite).Close()
+    ' Con el cartel parado, el boton acaba en "Com Error" y nadie tiene abierto el fichero: se puede abrir para escribir
+    Private Shared Sub SinRespuesta(ByVal boton As Button, ByVal stat As ToolStripStatusLabel, ByVal fichero As String)
+        Senal("STOP")
+        boton.PerformClick()
+        Assert.Equal("Com Error", stat.Text)
+        IO.File.Open(fichero, IO.FileMode.Open, IO.FileAccess.ReadWrite).Close()
     End Sub
 
     <Fact>
@@ -239,10 +242,7 @@ Public Class DeviceTests
         Try
             m = Mensajes()
             Assert.Equal(m.String7.Text, m.Stat.Text)
-            Senal("STOP")
-            m.Button3.PerformClick()
-            Assert.Equal("Com Error", m.Stat.Text)
-            Libre(temp & "1.tmp")
+            SinRespuesta(m.Button3, m.Stat, temp & "1.tmp")
             Assert.True(EsperarA(Function() m.Stat.Text = m.String8.Text, 20))
             m.Close()
             m = Nothing
@@ -251,19 +251,13 @@ Public Class DeviceTests
             a.Show()
             Assert.True(EsperarA(Function() a.Button3.Enabled, 20), "cartel no encontrado")
             Assert.Equal(a.String8.Text, a.Stat.Text)
-            Senal("STOP")
-            a.Button3.PerformClick()
-            Assert.Equal("Com Error", a.Stat.Text)
-            Libre(temp & ".tmp")
+            SinRespuesta(a.Button3, a.Stat, temp & ".tmp")
             Assert.True(EsperarA(Function() a.Stat.Text = a.String9.Text, 20))
             Reanudar()
             ElegirFichero(mem)
             a.Button1.PerformClick()
             Assert.True(EsperarA(Function() a.Button2.Enabled, 20))
-            Senal("STOP")
-            a.Button2.PerformClick()
-            Assert.Equal("Com Error", a.Stat.Text)
-            Libre(mem)
+            SinRespuesta(a.Button2, a.Stat, mem)
         Finally
             Reanudar()
             If m IsNot Nothing Then m.Close()
