@@ -248,7 +248,7 @@ out:            SerialPort.Write(BytesOut, 0, 128)
                 SerialPort.DiscardInBuffer()
                 SerialPort.DiscardOutBuffer()
                 SerialPort.Close()
-                Stat.Text = String6.Text
+                If Cancel_All = False Then Stat.Text = String6.Text
                 Me.Refresh()
             End If
         Catch ex As Exception
@@ -568,7 +568,7 @@ out:        BytesOut(0) = &H43
             SerialPort.DiscardInBuffer()
             SerialPort.DiscardOutBuffer()
             SerialPort.Close()
-            Stat.Text = String11.Text
+            If Cancel_All = False Then Stat.Text = String11.Text
             Me.Refresh()
         Catch ex As Exception
             If SerialPort.IsOpen Then SerialPort.Close()

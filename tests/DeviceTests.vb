@@ -231,6 +231,41 @@ Public Class DeviceTests
         End Try
     End Sub
 
+    ' Pulsa el boton y, en cuanto el estado dice trabajando, para el cartel y pulsa el mismo boton, que es Cancelar
+    Private Shared Sub PulsarYCancelar(ByVal f As MSGloader, ByVal boton As Button, ByVal trabajando As String)
+        Dim t As New Timer With {.Interval = 20}
+        AddHandler t.Tick, Sub()
+                               If f.Stat.Text <> trabajando Then Exit Sub
+                               t.Stop()
+                               Senal("STOP")
+                               boton.PerformClick()
+                           End Sub
+        t.Start()
+        boton.PerformClick()
+        t.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub Cancelar_el_envio_o_el_borrado_no_los_da_por_acabados()
+        Dim ss As String = Fichero("muchos.ss2")
+        Guardar(ss, Enumerable.Range(1, 200).Select(Function(i) New Editor.Mensaje With {.Titulo = "MENSAJE " & i, .Lines = {"LINEA"}}).ToArray())
+        Dim f As MSGloader = Mensajes()
+        Try
+            ElegirFichero(ss)
+            f.Button1.PerformClick()
+            PulsarYCancelar(f, f.Button2, f.String5.Text)
+            Assert.Equal(f.String18.Text, f.Stat.Text)
+            Reanudar()
+            Assert.True(EsperarA(Function() f.Button4.Enabled, 20))
+            Contestar(DialogResult.Yes)
+            PulsarYCancelar(f, f.Button4, f.String22.Text)
+            Assert.Equal(f.String18.Text, f.Stat.Text)
+        Finally
+            Reanudar()
+            f.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Si_el_cartel_no_contesta_los_ficheros_quedan_libres_y_la_busqueda_sigue()
         ' Como .NET bajo el depurador: tocar un control desde el hilo de la busqueda lanza una excepcion
