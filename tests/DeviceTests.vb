@@ -82,6 +82,20 @@ Public Class DeviceTests
         IO.File.Open(fichero, IO.FileMode.Open, IO.FileAccess.ReadWrite).Close()
     End Sub
 
+    ' Pulsa el boton y, en cuanto el estado dice trabajando, pulsa el mismo boton, que es Cancelar; con parar, antes para el cartel
+    Private Shared Sub PulsarYCancelar(ByVal boton As Button, ByVal stat As ToolStripStatusLabel, ByVal trabajando As String, ByVal parar As Boolean)
+        Dim t As New Timer With {.Interval = 20}
+        AddHandler t.Tick, Sub()
+                               If stat.Text <> trabajando Then Exit Sub
+                               t.Stop()
+                               If parar Then Senal("STOP")
+                               boton.PerformClick()
+                           End Sub
+        t.Start()
+        boton.PerformClick()
+        t.Stop()
+    End Sub
+
     <Fact>
     Public Sub Dos_mensajes_enviados_al_cartel_vuelven_iguales()
         Dim enviados(1) As Editor.Mensaje
@@ -210,17 +224,10 @@ Public Class DeviceTests
             Assert.Equal(f.String7.Text, f.Stat.Text)
             Assert.Equal(grande, LeerAudio(f, Fichero("leida-grande.mem")).Take(grande.Length).ToArray())
             ' Tras una lectura cancelada, Guardar no da por buena la memoria a medio leer
-            Dim cancelar As New Timer With {.Interval = 200}
-            AddHandler cancelar.Tick, Sub()
-                                          If f.Stat.Text <> f.String12.Text Then Exit Sub
-                                          cancelar.Stop()
-                                          f.Button3.PerformClick()
-                                      End Sub
             Dim parcial As String = Fichero("parcial.mem")
             IO.File.Delete(parcial)
             Assert.True(EsperarA(Function() f.Button3.Enabled, 20))
-            cancelar.Start()
-            f.Button3.PerformClick()
+            PulsarYCancelar(f.Button3, f.Stat, f.String12.Text, False)
             Assert.Equal(f.String13.Text, f.Stat.Text)
             Dim guardar As Timer = ElegirFichero(parcial)
             f.Button4.PerformClick()
@@ -231,20 +238,6 @@ Public Class DeviceTests
         End Try
     End Sub
 
-    ' Pulsa el boton y, en cuanto el estado dice trabajando, para el cartel y pulsa el mismo boton, que es Cancelar
-    Private Shared Sub PulsarYCancelar(ByVal f As MSGloader, ByVal boton As Button, ByVal trabajando As String)
-        Dim t As New Timer With {.Interval = 20}
-        AddHandler t.Tick, Sub()
-                               If f.Stat.Text <> trabajando Then Exit Sub
-                               t.Stop()
-                               Senal("STOP")
-                               boton.PerformClick()
-                           End Sub
-        t.Start()
-        boton.PerformClick()
-        t.Stop()
-    End Sub
-
     <Fact>
     Public Sub Cancelar_el_envio_o_el_borrado_no_los_da_por_acabados()
         Dim ss As String = Fichero("muchos.ss2")
@@ -253,12 +246,12 @@ Public Class DeviceTests
         Try
             ElegirFichero(ss)
             f.Button1.PerformClick()
-            PulsarYCancelar(f, f.Button2, f.String5.Text)
+            PulsarYCancelar(f.Button2, f.Stat, f.String5.Text, True)
             Assert.Equal(f.String18.Text, f.Stat.Text)
             Reanudar()
             Assert.True(EsperarA(Function() f.Button4.Enabled, 20))
             Contestar(DialogResult.Yes)
-            PulsarYCancelar(f, f.Button4, f.String22.Text)
+            PulsarYCancelar(f.Button4, f.Stat, f.String22.Text, True)
             Assert.Equal(f.String18.Text, f.Stat.Text)
         Finally
             Reanudar()
