@@ -121,8 +121,8 @@ Partial Public Class Editor
     End Sub
 
     Public Sub Editor_Camvia_Cartel()
-        ' GetCartel is called twice. Values 1 and 3 disable the second tab.
-        If GetCartel() = 1 Or GetCartel() = 3 Then
+        ' GetCartel is called twice. NORRATRA 700 and BRISA disable the second tab.
+        If GetCartel() = NORRATRA.CARTEL.NORRATRA700 Or GetCartel() = NORRATRA.CARTEL.BRISA Then
             TabControl.Controls(1).Enabled = False 'Si es una linea ocultamos la segundo Pestaña
 
         Else

@@ -2,8 +2,8 @@ Public Class NORRATRA
 #Region "ENUMS"
 #Region "CARTEL"
     ''' <summary>
-    ''' These numbers are what gets stored in settings and what NombreCartel and CaracteresXLinea
-    ''' match as literals 1 to 3, so renumbering would misread saved settings.
+    ''' These numbers are what gets stored in settings, so renumbering would misread saved
+    ''' settings.
     ''' </summary>
     Public Enum CARTEL
         NORRATRA700 = 1
@@ -41,11 +41,11 @@ Public Class NORRATRA
     Public Shared Function NombreCartel() As String
         Dim nombre As String = ""
         Select Case My.Settings.CARTEL
-            Case 1 ' NORRATRA 700
+            Case NORRATRA.CARTEL.NORRATRA700
                 nombre = "NORRATRA 700"
-            Case 2 ' NORRATRA 900
+            Case NORRATRA.CARTEL.NORRATRA900
                 nombre = "NORRATRA 900"
-            Case 3 ' BRISA
+            Case NORRATRA.CARTEL.BRISA
                 nombre = "BRISA"
             Case Else ' NORRATRA 900
                 nombre = "NORRATRA 900"
@@ -62,11 +62,11 @@ Public Class NORRATRA
         ' Only BRISA has 8 characters per line. Unknown values fall back to 10 without changing
         ' the stored setting.
         Select Case My.Settings.CARTEL
-            Case 1 ' Cartel NORRATRA 700
+            Case NORRATRA.CARTEL.NORRATRA700
                 numLinea = 10
-            Case 2 ' Cartel NORRATRA 900
+            Case NORRATRA.CARTEL.NORRATRA900
                 numLinea = 10
-            Case 3 ' Cartel BRISA
+            Case NORRATRA.CARTEL.BRISA
                 numLinea = 8
             Case Else
                 numLinea = 10
