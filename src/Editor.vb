@@ -31,7 +31,7 @@ Partial Public Class Editor
     Public TeclaPulsada As Char
 
 
-    Public uni2Cartel() As Unicode2Cartel
+    Public uni2Cartel() As ConversionUnicode.st_TablaUnicodeYCartel
 
     Private CartelUnicode As ConversionUnicode = New ConversionUnicode(Idioma)
 
@@ -64,7 +64,7 @@ Partial Public Class Editor
         Cursor = Cursors.AppStarting
 
         ' Init char set.
-        CharSet = New Caracteres(Idioma)
+        CharSet = New ConversionUnicode(Idioma)
         CaracteresXLinea = NORRATRA.CaracteresXLinea()
 
         ' Read characters table.
