@@ -124,7 +124,7 @@ Public Class ConversionUnicode
 
     End Function
 
-    Public Function ConvertirCrWToCartel(ByVal Lines() As String) As String()
+    Public Function ConvertirChrWToCartel(ByVal Lines() As String) As String()
         Dim i, n As Integer
         Dim caracter, caracter_cartel As Char
         ' For an empty array this declares zero elements. Input lines that are Nothing or empty
@@ -149,7 +149,7 @@ Public Class ConversionUnicode
     ''' The title is replaced only when it is not empty. Lines are rebuilt with the same
     ''' empty-to-Nothing rule as the array overload.
     ''' </summary>
-    Public Function ConvertirCrWToCartel(ByVal mensaje As Editor.Mensaje) As Editor.Mensaje
+    Public Function ConvertirChrWToCartel(ByVal mensaje As Editor.Mensaje) As Editor.Mensaje
         Dim i, n As Integer
         Dim caracter, caracter_cartel As Char
         Dim NewTitulo As String = ""
@@ -183,7 +183,7 @@ Public Class ConversionUnicode
         Return mensaje
     End Function
 
-    Public Function ConvertirCartelToCrhW(ByVal Lines() As String) As String()
+    Public Function ConvertirCartelToChrW(ByVal Lines() As String) As String()
         Dim i, n As Integer
         Dim caracter, caracter_unicode As Char
         Dim NewLines(Lines.Length - 1) As String
@@ -201,7 +201,7 @@ Public Class ConversionUnicode
         Return NewLines
     End Function
 
-    Public Function ConvertirCartelToCrhW(ByVal mensaje As Editor.Mensaje) As Editor.Mensaje
+    Public Function ConvertirCartelToChrW(ByVal mensaje As Editor.Mensaje) As Editor.Mensaje
         Dim i, n As Integer
         Dim caracter, caracter_unicode As Char
         Dim NewTitulo As String = ""

@@ -221,10 +221,10 @@ Partial Public Class Editor
                 Controls.Add(PreviewMsg)
                 Controls.Add(PreviewMsg1)
                 If Lineas IsNot Nothing Then
-                    PreviewMsg.SetVisualizador(CartelUnicode.ConvertirCrWToCartel(Lineas), Tipo_ES_SC, Tiempo_msg, False, False)
+                    PreviewMsg.SetVisualizador(CartelUnicode.ConvertirChrWToCartel(Lineas), Tipo_ES_SC, Tiempo_msg, False, False)
                     ' The second preview uses its own type and time and is the only one that can
                     ' be mirrored.
-                    PreviewMsg1.SetVisualizador(CartelUnicode.ConvertirCrWToCartel(Lineas), Tipo_ES_SC1, Tiempo_msg1, True, Espejo.Checked)
+                    PreviewMsg1.SetVisualizador(CartelUnicode.ConvertirChrWToCartel(Lineas), Tipo_ES_SC1, Tiempo_msg1, True, Espejo.Checked)
                 End If
             Else
                 Height = Height - 210
@@ -362,10 +362,10 @@ Partial Public Class Editor
         Timer1.Enabled = False
         Try
             If PreviewMsg IsNot Nothing Then
-                PreviewMsg.SetVisualizador(CartelUnicode.ConvertirCrWToCartel(Lineas), Tipo_ES_SC, Tiempo_msg, False, False)
+                PreviewMsg.SetVisualizador(CartelUnicode.ConvertirChrWToCartel(Lineas), Tipo_ES_SC, Tiempo_msg, False, False)
             End If
             If PreviewMsg1 IsNot Nothing Then
-                PreviewMsg1.SetVisualizador(CartelUnicode.ConvertirCrWToCartel(Lineas), Tipo_ES_SC1, Tiempo_msg1, True, Espejo.Checked)
+                PreviewMsg1.SetVisualizador(CartelUnicode.ConvertirChrWToCartel(Lineas), Tipo_ES_SC1, Tiempo_msg1, True, Espejo.Checked)
             End If
 
         Catch ex As Exception
@@ -466,7 +466,7 @@ Partial Public Class Editor
             stream.Close()
         End Try
         For i As Integer = 0 To MensList.Length - 1
-            MensList(i) = CartelUnicode.ConvertirCartelToCrhW(MensList(i))
+            MensList(i) = CartelUnicode.ConvertirCartelToChrW(MensList(i))
         Next
         Ruta = Archivo
         Refrescar_Lista()
@@ -482,7 +482,7 @@ Partial Public Class Editor
         If MensList IsNot Nothing Then
             ReDim Datos(MensList.Length - 1)
             For i As Integer = 0 To MensList.Length - 1
-                Datos(i) = CartelUnicode.ConvertirCrWToCartel(MensList(i))
+                Datos(i) = CartelUnicode.ConvertirChrWToCartel(MensList(i))
             Next
         End If
         Dim stream As New IO.FileStream(Ruta, IO.FileMode.Create)

@@ -86,9 +86,9 @@ Public Class CartelTests
         Assert.Equal("A"c, conv.Unicode2Cartel("A"c))
         Assert.Equal("A"c, conv.Cartel2Unicode("A"c))
         Dim msj As New Editor.Mensaje With {.Titulo = "AÑO [2]", .Lines = {"CAFÉ ÜBER", Nothing, "TREN " & Chr(139)}}
-        Dim cartel As Editor.Mensaje = conv.ConvertirCrWToCartel(msj)
+        Dim cartel As Editor.Mensaje = conv.ConvertirChrWToCartel(msj)
         Assert.Equal(ChrW(209), cartel.Titulo(1))
-        Dim vuelta As Editor.Mensaje = conv.ConvertirCartelToCrhW(cartel)
+        Dim vuelta As Editor.Mensaje = conv.ConvertirCartelToChrW(cartel)
         Assert.Equal(msj.Titulo, vuelta.Titulo)
         Assert.Equal(msj.Lines, vuelta.Lines)
         m.Close()
