@@ -15,10 +15,8 @@ Public Class Cartel
     Private ModoEspejo As Boolean = False
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim Color As Brush
-        Dim i, x, y, PuntosY As Integer
-        Dim MiColor = New SolidBrush(Drawing.Color.Red)
-        Color = MiColor
+        Dim i, x, y, PosicionX As Integer
+        Dim MiColor As New SolidBrush(Drawing.Color.Red)
         Dim MatrizImagen As Bitmap
 
         ' BRISA signs use a narrower 487-pixel bitmap; other types use 607, the designed size of
@@ -92,7 +90,7 @@ coloreaimagen:
         If ModoEspejo = False Then
             For x = 0 To PuntosX
                 ' Rellena la linea de led uitilizando la matriz inversa
-                PuntosY = x * 10 + 5
+                PosicionX = x * 10 + 5
                 ' Only bits 0 to 6 of each column byte are lit. That gives seven rows of 6-pixel
                 ' dots on a 10-pixel pitch, so column 59 sits at x = 595.
                 For i = 0 To 6
@@ -101,15 +99,15 @@ coloreaimagen:
                     If MatrizInversa(x) Is Nothing Then
                         Exit For
                     ElseIf MatrizInversa(x).Get(i) = True Then
-                        graphic.FillEllipse(Color, PuntosY, y, 6, 6)
-                        graphic.DrawEllipse(System.Drawing.Pens.Red, PuntosY, y, 6, 6)
+                        graphic.FillEllipse(MiColor, PosicionX, y, 6, 6)
+                        graphic.DrawEllipse(System.Drawing.Pens.Red, PosicionX, y, 6, 6)
                     End If
                 Next
             Next
         Else
             For x = 0 To PuntosX
                 ' Rellena la linea de led uitilizando la matriz inversa
-                PuntosY = x * 10 + 5
+                PosicionX = x * 10 + 5
                 For i = 0 To 6
                     y = i * 10 + 5
                     ' Mirror mode reads the columns from the right end, which reverses the sign
@@ -117,8 +115,8 @@ coloreaimagen:
                     If MatrizInversa(PuntosX - x) Is Nothing Then
                         Exit For
                     ElseIf MatrizInversa(PuntosX - x).Get(i) = True Then
-                        graphic.FillEllipse(Color, PuntosY, y, 6, 6)
-                        graphic.DrawEllipse(System.Drawing.Pens.Red, PuntosY, y, 6, 6)
+                        graphic.FillEllipse(MiColor, PosicionX, y, 6, 6)
+                        graphic.DrawEllipse(System.Drawing.Pens.Red, PosicionX, y, 6, 6)
                     End If
                 Next
             Next
