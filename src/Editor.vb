@@ -95,7 +95,7 @@ Partial Public Class Editor
             ' member unset.
             ReDim Preserve uni2Cartel(lineasFichero.Length)
             For x As Integer = 0 To lineasFichero.Length - 1
-                Dim p() As String = lineasFichero(x).Split(CChar(";"))
+                Dim p() As String = lineasFichero(x).Split(";"c)
                 If p.Length = 4 Then
                     If p(0) <> "" Then
                         uni2Cartel(x).CharUnicode = p(0)
@@ -289,12 +289,12 @@ Partial Public Class Editor
 
     Private Sub TextBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextScroll.KeyDown, TextBox7.KeyDown, TextBox8.KeyDown, TextBox5.KeyDown, TextBox6.KeyDown, TextBox3.KeyDown, TextBox4.KeyDown, TextBox2.KeyDown, TextBox1.KeyDown, TextScroll1.KeyDown, TextBox15.KeyDown, TextBox16.KeyDown, TextBox13.KeyDown, TextBox14.KeyDown, TextBox11.KeyDown, TextBox12.KeyDown, TextBox10.KeyDown, TextBox9.KeyDown
         ' KeyData is compared exactly, so a modifier other than Shift does not match.
-        If CInt(e.KeyData) = Keys.OemBackslash Then
+        If e.KeyData = Keys.OemBackslash Then
 
             e.SuppressKeyPress = True
             SendKeys.Send(Chr(139)) 'Icono tren
 
-        ElseIf CInt(e.KeyData) = (Keys.OemBackslash Or Keys.Shift) Then
+        ElseIf e.KeyData = (Keys.OemBackslash Or Keys.Shift) Then
 
             e.SuppressKeyPress = True
             SendKeys.Send(Chr(155))

@@ -66,16 +66,12 @@ Public Class Main
 
     Public Sub Crear_mdi_child(Optional ByVal Ruta As String = "")
 
-        ' frm is declared as Object, so Ruta and the other members are reached by late binding. A
-        ' misspelt member only fails at run time.
-        Dim frm As Object
+        Dim frm As Editor
         ' The counter advances before the dialog, so a cancelled New still uses up a number.
         m_ChildFormNumber = m_ChildFormNumber + 1
         If Ruta = "" Then
             Dim CartelSel As New CartelSelect
-            Dim Ans As Windows.Forms.DialogResult = New Windows.Forms.DialogResult
-            Ans = CartelSel.ShowDialog()
-            If Ans = Windows.Forms.DialogResult.Cancel Then
+            If CartelSel.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
                 Exit Sub
             End If
             frm = New Editor
@@ -84,10 +80,9 @@ Public Class Main
             ' "3".
             frm.Text = NORRATRA.NombreCartel + " - " + NORRATRA.NombreIdioma(NORRATRA.GetIdioma) + " - " + Me.String1.Text & m_ChildFormNumber
         Else
-            Dim Type As String = System.IO.Path.GetExtension(Ruta)
             ' The extension is handed to NORRATRA before the Editor is created and before the title
             ' reads NORRATRA.NombreCartel and NORRATRA.NombreIdioma.
-            NORRATRA.SetByExtension(Type)
+            NORRATRA.SetByExtension(System.IO.Path.GetExtension(Ruta))
             frm = New Editor
             frm.Ruta = Ruta
             frm.Text = NORRATRA.NombreCartel + " - " + NORRATRA.NombreIdioma(NORRATRA.GetIdioma) + " - " + Ruta
@@ -309,7 +304,7 @@ Public Class Main
         Dim intCharFit, intMaxLinesOnPage As Integer
         Dim sf As StringFormat
         Dim rectCanvas As RectangleF
-        Dim intMaxHeightOfPage, intLineSizeInCharacters, intLinesFilled As Integer
+        Dim intMaxHeightOfPage, intLinesFilled As Integer
         Dim intMaximumWidthOfPage As Integer
         Dim intLPosition, intTPosition As Integer
         With pdoc.DefaultPageSettings
@@ -493,13 +488,12 @@ Public Class Main
 
     End Sub
     Private Function StartUpOpen(ByVal Filename As String) As Boolean
-        Dim A As String = Filename
         Try
             Crear_mdi_child(Filename)
             With FrmActivo
-                .Abrir_Archivo(A)
-                .Text = NORRATRA.NombreCartel + " - " + NORRATRA.NombreIdioma(NORRATRA.GetIdioma) + " - " + A
-                .Ruta = A
+                .Abrir_Archivo(Filename)
+                .Text = NORRATRA.NombreCartel + " - " + NORRATRA.NombreIdioma(NORRATRA.GetIdioma) + " - " + Filename
+                .Ruta = Filename
             End With
 
 
