@@ -130,7 +130,6 @@ Public Class Audio
 
                 sr = New System.IO.FileStream(Archivo, IO.FileMode.Open)
                 Dim reader As New System.IO.BinaryReader(sr)
-                Dim filebytes As String = Convert.ToBase64String(reader.ReadBytes(sr.Length))
                 Dim dato As String = ""
                 Dim dato1 As String = ""
                 Dim bytes(33) As Byte
@@ -317,10 +316,8 @@ Public Class Audio
             Fichero_Leido = False
             sw = New System.IO.FileStream(Fil, IO.FileMode.Create, IO.FileAccess.Write)
             Dim writer As New System.IO.BinaryWriter(sw)
-            Dim dato As String = ""
             Dim largocabeceraok As Boolean = False
             Dim bytes(31) As Byte
-            Dim header As Byte = 0
             Dim header1 As String = ""
             Dim Modo As Integer = 0
             Dim Cantidad As Double = 0

@@ -301,15 +301,11 @@ out:            SerialPort.Write(BytesOut, 0, 128)
         Try
             OutFile = New IO.FileStream(Filtmp, IO.FileMode.Create, IO.FileAccess.Write)
             Dim formatter As New BinaryFormatter
-            Dim temp As String = ""
             Dim ComOff As Boolean = False
             Dim Inbuffer(0 To 256) As Byte
-            Dim readBuffer(0 To 128) As Byte
-            Dim TimeOut As Byte
             Dim Version As String = ""
             Dim Numreads As Integer = 0
             Dim counter As Double = 0
-            Dim read As Double = 0
             Dim readbyte As String = ""
             ' The messages read; MSGS keeps the ones loaded with Button1, whose frames Grabar sends
             Dim MSGS() As Editor.Mensaje
@@ -701,7 +697,6 @@ out:        BytesOut(0) = &H43
                     ProgressBar.Maximum = MSGS.Length * 2
                     For i As Long = 0 To MSGS.Length * 2 - 1
                         Bytes_OutFile.Write(DatosStr, i * 128, 128)
-                        Dim Temp As String = ""
                         If Cancel_All = True Then
                             Stat.Text = String18.Text
                             Me.Refresh()
