@@ -48,7 +48,7 @@ Public Class Main
                     End If
                 Next
             End If
-            'resto del c¢digo (programa principal)
+            'resto del código (programa principal)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
