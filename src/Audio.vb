@@ -157,7 +157,6 @@ Public Class Audio
                     Return savebtnstatus
                 End If
 
-                sr.Position = 0
                 ' The file is read into whole 32-byte blocks: 100 bytes give 4 blocks, the last
                 ' one padded with zeros.
                 Dim semitramas As Integer = Math.Ceiling(sr.Length / 32)
