@@ -332,7 +332,6 @@ out:            SerialPort.Write(BytesOut, 0, 128)
                 Me.Refresh()
                 Exit Function
             End If
-            If Not MSGS Is Nothing Then Array.Clear(MSGS, 0, MSGS.Length)
             ReDim MSGS(-1)
             Stat.Text = String12.Text
             Me.Refresh()
