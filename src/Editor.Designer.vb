@@ -148,6 +148,7 @@ Partial Class Editor
         Me.RadioButton1.Checked = True
         Me.RadioButton1.Location = New System.Drawing.Point(280, 8)
         Me.RadioButton1.Name = "RadioButton1"
+        Me.RadioButton1.Size = New System.Drawing.Size(52, 17)
         Me.RadioButton1.TabIndex = 6
         Me.RadioButton1.TabStop = True
         Me.RadioButton1.Text = "Static"
@@ -158,6 +159,7 @@ Partial Class Editor
         Me.RadioButton2.AutoSize = True
         Me.RadioButton2.Location = New System.Drawing.Point(280, 34)
         Me.RadioButton2.Name = "RadioButton2"
+        Me.RadioButton2.Size = New System.Drawing.Size(51, 17)
         Me.RadioButton2.TabIndex = 7
         Me.RadioButton2.TabStop = True
         Me.RadioButton2.Text = "Scroll"
