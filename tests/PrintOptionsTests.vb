@@ -26,6 +26,13 @@ Public Class PrintOptionsTests
         Return paginas
     End Function
 
+    ' Lo que escribe la orden dada
+    Private Shared Function Salida(ByVal orden As String, ByVal argumentos As String) As String
+        Dim p As Process = Process.Start(New ProcessStartInfo(orden, argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Salida = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+    End Function
+
     ' Abre Tools > Options y ejecuta accion sobre el cuadro
     Private Shared Sub Opciones(ByVal m As Main, ByVal accion As Action(Of CartelConf))
         AlAbrir("CartelConf", Sub(f) accion(CType(f, CartelConf)))
@@ -44,6 +51,25 @@ Public Class PrintOptionsTests
         m.PrintSetupToolStripMenuItem.PerformClick()
         ' En apaisado caben menos lineas por pagina
         Assert.True(PaginasDeLaVistaPrevia(m) > vertical)
+        m.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Print_lleva_al_papel_cada_linea_de_un_listado_de_varias_paginas()
+        Dim m As Main = MainConListado()
+        ' La impresora PDF deja cada trabajo en ~/PDF; pdftotext (poppler-utils) lo lee
+        Dim carpeta As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim antes As String() = If(IO.Directory.Exists(carpeta), IO.Directory.GetFiles(carpeta), {})
+        Contestar(DialogResult.Yes)
+        AlAbrir("DialogForm", Sub(f) f.AcceptButton.PerformClick())
+        m.PrintToolStripButton.PerformClick()
+        ' El trabajo sale de la cola de CUPS cuando el PDF esta escrito
+        Assert.True(EsperarA(Function() Salida("lpstat", "-o") = "" AndAlso IO.Directory.Exists(carpeta) AndAlso IO.Directory.GetFiles(carpeta).Length > antes.Length, 60), "Sin PDF impreso en " & carpeta)
+        Dim texto As String = Salida("pdftotext", "-layout """ & IO.Directory.GetFiles(carpeta).Except(antes).First() & """ -")
+        Dim doc As String = GetType(Main).GetField("DocStr", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(m)
+        Dim lineas = Function(s As String) s.Split({vbLf, vbFormFeed}, StringSplitOptions.None).Select(Function(l) l.Trim()).Where(Function(l) l <> "")
+        Assert.True(Split(texto, vbFormFeed).Length > 2, "Una sola pagina") ' pdftotext cierra cada pagina con un salto de pagina
+        Assert.Equal(lineas(doc), lineas(texto))
         m.Close()
     End Sub
 
