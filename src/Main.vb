@@ -313,6 +313,15 @@ Public Class Main
             intLPosition = .Margins.Left
             intTPosition = .Margins.Top
         End With
+        ' PaperSize gives portrait dimensions, so width and height are swapped for landscape.
+        ' Units are hundredths of an inch: Letter 850x1100 with 100 margins gives 650x900, or
+        ' 900x650 in landscape.
+        If pdoc.DefaultPageSettings.Landscape Then
+            Dim intTemp As Integer
+            intTemp = intMaxHeightOfPage
+            intMaxHeightOfPage = intMaximumWidthOfPage
+            intMaximumWidthOfPage = intTemp
+        End If
         ' Under Mono the printer's Graphics draws one unit as one point (1/72 inch), not as the
         ' hundredth of an inch of the page settings; the preview's Graphics does use hundredths.
         ' So the printer draws in points, and the page figures are turned into points.
@@ -322,15 +331,6 @@ Public Class Main
             intMaximumWidthOfPage = intMaximumWidthOfPage * 72 / 100
             intLPosition = intLPosition * 72 / 100
             intTPosition = intTPosition * 72 / 100
-        End If
-        ' PaperSize gives portrait dimensions, so width and height are swapped for landscape.
-        ' Units are hundredths of an inch: Letter 850x1100 with 100 margins gives 650x900, or
-        ' 900x650 in landscape.
-        If pdoc.DefaultPageSettings.Landscape Then
-            Dim intTemp As Integer
-            intTemp = intMaxHeightOfPage
-            intMaxHeightOfPage = intMaximumWidthOfPage
-            intMaximumWidthOfPage = intTemp
         End If
         intMaxLinesOnPage = intMaxHeightOfPage / prtFont.Height
         rectCanvas = New RectangleF(intLPosition, intTPosition, intMaximumWidthOfPage, intMaxHeightOfPage)
