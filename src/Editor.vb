@@ -292,12 +292,12 @@ Partial Public Class Editor
         If e.KeyData = Keys.OemBackslash Then
 
             e.SuppressKeyPress = True
-            SendKeys.Send(Chr(139)) 'Icono tren
+            DirectCast(sender, TextBox).SelectedText = Chr(139) 'Icono tren
 
         ElseIf e.KeyData = (Keys.OemBackslash Or Keys.Shift) Then
 
             e.SuppressKeyPress = True
-            SendKeys.Send(Chr(155))
+            DirectCast(sender, TextBox).SelectedText = Chr(155)
 
         End If
 

@@ -140,6 +140,20 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub La_tecla_del_tren_escribe_su_icono_en_el_cursor()
+        Dim m As Main = NuevoMain()
+        Dim ed As Editor = NuevoEditor(m, NORRATRA.CARTEL.NORRATRA700, NORRATRA.IDIOMA.WE)
+        Dim tecla As MethodInfo = GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic)
+        ed.TextBox2.Text = "Via3"
+        ed.TextBox2.SelectionStart = 3
+        tecla.Invoke(ed.TextBox2, New Object() {New KeyEventArgs(Keys.OemBackslash)})
+        Assert.Equal("Via‹3", ed.TextBox2.Text)
+        tecla.Invoke(ed.TextBox2, New Object() {New KeyEventArgs(Keys.OemBackslash Or Keys.Shift)})
+        Assert.Equal("Via‹›3", ed.TextBox2.Text)
+        m.Close()
+    End Sub
+
+    <Fact>
     Public Sub El_listado_de_impresion_lleva_los_dos_mensajes()
         Dim m As Main = NuevoMain()
         Dim ed As Editor = NuevoEditor(m, NORRATRA.CARTEL.NORRATRA900, NORRATRA.IDIOMA.WE)
