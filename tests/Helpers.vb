@@ -12,6 +12,8 @@ Public Module Helpers
         For Each f As String In {"charsWE.h", "convertWE.h", "SmartSign2.chm"}
             IO.File.Copy(IO.Path.Combine(origen, f), IO.Path.Combine(destino, f), True)
         Next
+        ' Los dialogos de fichero de Mono se abren en el escritorio y, si esa carpeta no existe, no aceptan la ruta escrita
+        IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
     End Sub
 
     ' Cuando se abra un formulario modal cuyo tipo se llama typeName, ejecuta accion sobre el (una vez);
